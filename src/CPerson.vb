@@ -21,7 +21,7 @@ Module CPerson
     Public MyDir As String = GetIncPath(Application.StartupPath)    '程序所在路径
     ''' <summary>
     ''' Module fields are initialised in declaration order, so MyDir must stay above ImageDir.
-    ''' GetIncPath makes sure MyDir ends in "\".
+    ''' GetIncPath makes sure MyDir ends in the path separator.
     ''' </summary>
     Public ImageDir As String = MyDir & "Image\"                    '程序所在路径下图片的位置
     Public StyleFN As String = "\TextStyle.PH"                      '记录防线与样式的数据的位置
@@ -86,7 +86,7 @@ Module CPerson
 
     '==============================================================
     '* 函数名：GetIncPath
-    '* 功 能：在PathS末尾加上"\"
+    '* 功 能：在PathS末尾加上路径分隔符(Windows 为"\")
     '* 参 数：
     '*     PathS  - 要处理的绝对路径
     '* 返回值：返回处理过的路径
@@ -94,12 +94,12 @@ Module CPerson
     '==============================================================
     Public Function GetIncPath(ByVal PathS As String) As String
         ' Trim runs first so a trailing space is not taken as the last character. An empty or
-        ' all-blank PathS makes Substring(-1) throw. Example: "C:\Notes\Log" becomes
-        ' "C:\Notes\Log\", while "C:\Notes\" comes back unchanged.
+        ' all-blank PathS makes Substring(-1) throw. The separator is the platform's, so on
+        ' Windows "C:\Notes\Log" becomes "C:\Notes\Log\", while "C:\Notes\" comes back unchanged.
         Dim strS As String = Trim(PathS)
 
-        If strS.Substring(strS.Length - 1) <> "\" Then
-            strS = Trim(PathS) & "\"
+        If strS.Substring(strS.Length - 1) <> Path.DirectorySeparatorChar Then
+            strS = Trim(PathS) & Path.DirectorySeparatorChar
         End If
 
         Return strS
@@ -281,7 +281,7 @@ Module CPerson
     ByVal ProgDel As Progress, Optional ByRef ImageW As Integer = 0, _
     Optional ByRef ImageH As Integer = 0) As Bitmap
         ' Sub-item 7 (folder) and sub-item 1 (file name) are joined directly, so the folder text
-        ' is expected to end with "\".
+        ' is expected to end with the path separator.
         Dim HStream As New FileStream(LVItem.SubItems(7).Text & LVItem.SubItems(1).Text, FileMode.Open, FileAccess.Read)
         Dim HImage As New Bitmap(HStream)
         Dim I As Integer
