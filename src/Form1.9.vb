@@ -177,15 +177,10 @@ Partial Public Class Form1
     End Sub
 
     Private Sub ListView1_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListView1.DoubleClick
-
-    End Sub
-
-    Private Sub ListView1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ListView1.MouseDown
-        ' The second click of a double click opens the properties dialog, which itself requires
-        ' exactly one selected item.
-        If e.Clicks = 2 And e.Button = MouseButtons.Left Then
-            MenuItem11.PerformClick()
-        End If
+        ' A double click opens the properties dialog, which itself requires exactly one selected
+        ' item. It opens once the second click is released: opened on the press, the release went
+        ' to the dialog and Mono then counted every later click on the list as a double click.
+        MenuItem11.PerformClick()
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick

@@ -204,7 +204,7 @@ Public Class SaveFileNameF
     ''' HFL is ByRef, so a name retyped after a clash stays in HFileL. PathName is joined directly
     ''' to the names, so it must end with a separator.
     ''' </summary>
-    Private Function SvaeFName(ByRef SLV As ListViewItem, ByRef HFL As HandleFileL) As Boolean
+    Private Function SvaeFName(ByVal SLV As ListViewItem, ByRef HFL As HandleFileL) As Boolean
         Try
             '重命名
             '找到文件完全路径
