@@ -175,7 +175,9 @@ Public Class ModalAnswers
                 If Replies.Count > 0 AndAlso D.GetType().Name = Replies.Peek().Key Then
                     Answered.Add(D)
                     Captions.Add(D.Text)
-                    Replies.Dequeue().Value.Invoke(D)
+                    ' Run from the dialog's own queue, not inside Tick, so that a dialog the reply
+                    ' opens in turn is still answered.
+                    D.BeginInvoke(Replies.Dequeue().Value, D)
                     Exit Sub
                 ElseIf D.GetType().Name = "MessageBoxForm" Then
                     Answered.Add(D)
