@@ -60,7 +60,7 @@ Public Class SaveFileNameF
                 HFPath = (HFileL(I).PathName & HFileL(I).NewFName).ToUpper
                 NExName = IO.Path.GetFileNameWithoutExtension(HFPath)
                 For J = I + 1 To HFileL.Length - 1
-                    If HFPath = (HFileL(I).PathName & HFileL(J).NewFName).ToUpper Then
+                    If HFPath = (HFileL(J).PathName & HFileL(J).NewFName).ToUpper Then
                         '己与条目I重复
                         HFileL(J).IsRF = True
                         If RepF Is Nothing Then

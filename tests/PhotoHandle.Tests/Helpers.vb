@@ -170,23 +170,20 @@ Public Class ModalAnswers
     End Property
 
     Private Sub Clock_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Clock.Tick
-        For Each D As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If D.Modal AndAlso D.Visible AndAlso Not Answered.Contains(D) Then
-                If Replies.Count > 0 AndAlso D.GetType().Name = Replies.Peek().Key Then
-                    Answered.Add(D)
-                    Captions.Add(D.Text)
-                    ' Run from the dialog's own queue, not inside Tick, so that a dialog the reply
-                    ' opens in turn is still answered.
-                    D.BeginInvoke(Replies.Dequeue().Value, D)
-                    Exit Sub
-                ElseIf D.GetType().Name = "MessageBoxForm" Then
-                    Answered.Add(D)
-                    Captions.Add(D.Text)
-                    D.DialogResult = OtherMessages
-                    Exit Sub
-                End If
-            End If
-        Next
+        ' Only the newest dialog takes input, so it is the one to answer.
+        Dim D As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(O) O.Modal AndAlso O.Visible AndAlso Not Answered.Contains(O))
+        If D Is Nothing Then Exit Sub
+        If Replies.Count > 0 AndAlso D.GetType().Name = Replies.Peek().Key Then
+            Answered.Add(D)
+            Captions.Add(D.Text)
+            ' Run from the dialog's own queue, not inside Tick, so that a dialog the reply opens in
+            ' turn is still answered.
+            D.BeginInvoke(Replies.Dequeue().Value, D)
+        ElseIf D.GetType().Name = "MessageBoxForm" Then
+            Answered.Add(D)
+            Captions.Add(D.Text)
+            D.DialogResult = OtherMessages
+        End If
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

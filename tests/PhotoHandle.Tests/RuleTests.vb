@@ -178,6 +178,20 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Public Sub RenameFindsNoClashBetweenTheSameNameInTwoFolders()
+        Dim Folder As String = NewFolder(), Other As String = NewFolder()
+        F = StartForm()
+        AddFiles(F, MakePicture(Folder, "x.jpg", 8, 8, Color.Red), MakePicture(Other, "y.jpg", 8, 8, Color.Red))
+
+        Using Answers As ModalAnswers = (New ModalAnswers()).Message(DialogResult.Yes).Reply("SaveFileNameF", Sub(D) D.Close())
+            F.BNewName.PerformClick()
+            Assert.Equal({"提示", "重命名"}, Answers.Captions)
+        End Using
+
+        Assert.True(File.Exists(Folder & "插入文字.jpg") And File.Exists(Other & "插入文字.jpg"))
+    End Sub
+
+    <Fact>
     Public Sub RenameOntoAnExistingFileLeavesTheFileWhenNoOtherNameIsGiven()
         Dim Folder As String = NewFolder()
         MakePicture(Folder, "y.jpg", 8, 8, Color.Green)
