@@ -178,6 +178,29 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Public Sub ProcessingThenWritesThePagesOfTheSavedPictures()
+        Dim Folder As String = NewFolder(), Out As String = NewFolder(), Web As String = NewFolder()
+        F = StartForm()
+        AddFiles(F, MakePicture(Folder, "a.jpg", 80, 60, Color.Red))
+        F.RBPicSize1.Checked = True
+        F.NUDPicSize1.Value = 50
+        F.TBPath2.Text = Out
+        F.CBAnotSPic.Checked = True
+        F.CBShortForWeb.Checked = True
+
+        Using Answers As ModalAnswers = (New ModalAnswers()).Message(DialogResult.Yes) _
+                .Reply("DialogForm", Sub(D) ChooseFile(D, Web & "index.htm")).Message(DialogResult.OK) _
+                .Reply("BornF", Sub(D) D.Close())
+            PressToolbar(F, 3)
+            Assert.Equal(0, Answers.Unused)
+        End Using
+
+        Dim Page As String = File.ReadAllText(Web & "index.htm")
+        Assert.Contains("<img src=""" & Out & "a.jpg""", Page)
+        Assert.Contains("<br>a 40x30</td>", Page)
+    End Sub
+
+    <Fact>
     Public Sub RenameFindsNoClashBetweenTheSameNameInTwoFolders()
         Dim Folder As String = NewFolder(), Other As String = NewFolder()
         F = StartForm()
