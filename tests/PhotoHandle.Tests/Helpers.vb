@@ -116,12 +116,6 @@ Module Helpers
         Return FileName
     End Function
 
-    Public Function LoadPicture(ByVal FileName As String) As Bitmap
-        Using S As New FileStream(FileName, FileMode.Open, FileAccess.Read)
-            Return New Bitmap(New Bitmap(S))
-        End Using
-    End Function
-
     ''' <summary>
     ''' Types FileName into an open or save dialog and presses its Open or Save button.
     ''' </summary>

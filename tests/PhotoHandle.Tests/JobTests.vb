@@ -325,12 +325,12 @@ Public Class JobTests
 
         Dim Saved As String() = Directory.GetFiles(Out).OrderBy(Function(N) N).ToArray()
         Assert.Equal({"A.BMP", "A2.BMP"}, Saved.Select(Function(N) Path.GetFileName(N).ToUpper()).ToArray())
-        Using First As Bitmap = LoadPicture(Saved(0)), Second As Bitmap = LoadPicture(Saved(1))
+        Using S As New FileStream(Saved(0), FileMode.Open, FileAccess.Read), First As New Bitmap(S)
             Assert.Equal(New Size(40, 30), First.Size)
-            Assert.Equal(New Size(20, 10), Second.Size)
+            Assert.Equal(ImageFormat.Bmp.Guid, First.RawFormat.Guid)
         End Using
-        Using S As New FileStream(Saved(0), FileMode.Open, FileAccess.Read), Saved0 As New Bitmap(S)
-            Assert.Equal(ImageFormat.Bmp.Guid, Saved0.RawFormat.Guid)
+        Using S As New FileStream(Saved(1), FileMode.Open, FileAccess.Read), Second As New Bitmap(S)
+            Assert.Equal(New Size(20, 10), Second.Size)
         End Using
     End Sub
 
