@@ -494,9 +494,10 @@ Public Class BornF
 
 #Region "  按钮触发事件:"
 
-    Private Sub BornF_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' The form is shown before Load runs the long analysis and processing, so progress is
-        ' visible while they run.
+    Private Sub BornF_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+        ' The long analysis and processing run once the form is on screen, so progress, pause and
+        ' stop are there while they run. Under Mono, Visible = True inside Load does not put the
+        ' form on screen yet, hence Shown.
         Me.Visible = True
 
         ' The phase weights sum to 100: 3 for analysis, 92 or 97 for images, and 5 or 0 for the

@@ -1,6 +1,6 @@
 ''' <summary>
-''' Runs either a batch rename (CateI 1) or web page generation (CateI 2) straight from Load. Any
-''' other CateI value does nothing but enable the button.
+''' Runs either a batch rename (CateI 1) or web page generation (CateI 2) as soon as it is shown.
+''' Any other CateI value does nothing but enable the button.
 ''' </summary>
 Public Class SaveFileNameF
     '保存重名命方案
@@ -269,9 +269,9 @@ Public Class SaveFileNameF
             Return False
         End Try
     End Function
-    Private Sub SaveFileNameF_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' Load runs the whole job before it returns, so the form is shown first to display
-        ' progress.
+    Private Sub SaveFileNameF_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+        ' The whole job runs once the form is on screen, so its progress shows; under Mono,
+        ' Visible = True inside Load does not put the form on screen yet, hence Shown.
         Visible = True
         Button1.Enabled = False
         Dim BBB As Boolean = True

@@ -127,14 +127,15 @@ End Module
 
 ''' <summary>
 ''' Answers the modal dialogs that open while it lives, in the order they were queued: each reply
-''' names the dialog's class (a message box is a MessageBoxForm, a file dialog a DialogForm) and
-''' what to do with it. A message box that is not next in the queue gets the answer given to New.
+''' names the dialog's class (a message box is a MessageBoxForm, a file dialog a DialogForm), when
+''' it may be answered, and what to do with it. A message box that is not next in the queue gets
+''' the answer given to New.
 ''' </summary>
 Public Class ModalAnswers
     Implements IDisposable
 
     Private WithEvents Clock As New Timer
-    Private ReadOnly Replies As New Queue(Of KeyValuePair(Of String, Action(Of Form)))
+    Private ReadOnly Replies As New Queue(Of Tuple(Of String, Action(Of Form), Func(Of Form, Boolean)))
     Private ReadOnly Answered As New List(Of Form)
     Private ReadOnly OtherMessages As DialogResult
     Public ReadOnly Captions As New List(Of String)
@@ -145,13 +146,20 @@ Public Class ModalAnswers
         Clock.Start()
     End Sub
 
-    Public Function Reply(ByVal Kind As String, ByVal Act As Action(Of Form)) As ModalAnswers
-        Replies.Enqueue(New KeyValuePair(Of String, Action(Of Form))(Kind, Act))
+    Public Function Reply(ByVal Kind As String, ByVal Act As Action(Of Form), Optional ByVal Ready As Func(Of Form, Boolean) = Nothing) As ModalAnswers
+        Replies.Enqueue(Tuple.Create(Kind, Act, If(Ready, Function(D As Form) True)))
         Return Me
     End Function
 
     Public Function Message(ByVal Answer As DialogResult) As ModalAnswers
         Return Reply("MessageBoxForm", Sub(D) D.DialogResult = Answer)
+    End Function
+
+    ''' <summary>
+    ''' Closes a BornF or SaveFileNameF once its job is over, which enables its Button1.
+    ''' </summary>
+    Public Function Finish(ByVal Kind As String) As ModalAnswers
+        Return Reply(Kind, Sub(D) D.Close(), Function(D) D.Controls("Button1").Enabled)
     End Function
 
     ''' <summary>
@@ -167,12 +175,16 @@ Public Class ModalAnswers
         ' Only the newest dialog takes input, so it is the one to answer.
         Dim D As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(O) O.Modal AndAlso O.Visible AndAlso Not Answered.Contains(O))
         If D Is Nothing Then Exit Sub
-        If Replies.Count > 0 AndAlso D.GetType().Name = Replies.Peek().Key Then
+        If Replies.Count > 0 AndAlso D.GetType().Name = Replies.Peek().Item1 AndAlso Replies.Peek().Item3(D) Then
+            Dim Act As Action(Of Form) = Replies.Dequeue().Item2
             Answered.Add(D)
             Captions.Add(D.Text)
             ' Run from the dialog's own queue, not inside Tick, so that a dialog the reply opens in
-            ' turn is still answered.
-            D.BeginInvoke(Replies.Dequeue().Value, D)
+            ' turn is still answered; afterwards a later reply may answer the same dialog again.
+            D.BeginInvoke(New MethodInvoker(Sub()
+                                                Act(D)
+                                                Answered.Remove(D)
+                                            End Sub))
         ElseIf D.GetType().Name = "MessageBoxForm" Then
             Answered.Add(D)
             Captions.Add(D.Text)

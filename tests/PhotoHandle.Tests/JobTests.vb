@@ -318,7 +318,7 @@ Public Class JobTests
                 Assert.Equal(2, R.ListView1.Items.Count)
                 R.ListView1.Items(1).Text = "a2"
                 R.Button1.PerformClick()
-            End Sub).Message(DialogResult.OK).Reply("BornF", Sub(D) D.Close())
+            End Sub).Message(DialogResult.OK).Finish("BornF")
             PressToolbar(F, 3)
             Assert.Equal(0, Answers.Unused)
         End Using
@@ -350,7 +350,7 @@ Public Class JobTests
                 R.ListView1.Items(1).Text = "two"
                 R.ListView1.Items(2).Text = "three"
                 R.Button1.PerformClick()
-            End Sub).Reply("SaveFileNameF", Sub(D) D.Close())
+            End Sub).Finish("SaveFileNameF")
             F.BNewName.PerformClick()
             Assert.Equal(0, Answers.Unused)
         End Using
@@ -367,7 +367,7 @@ Public Class JobTests
         AddFiles(F, Enumerable.Range(1, 18).Select(Function(I) MakePicture(Folder, "p" & I.ToString("00") & ".jpg", 8, 6, Color.Red)).ToArray())
 
         Using Answers As ModalAnswers = (New ModalAnswers()).Message(DialogResult.Yes) _
-                .Reply("DialogForm", Sub(D) ChooseFile(D, Web & "index.htm")).Reply("SaveFileNameF", Sub(D) D.Close())
+                .Reply("DialogForm", Sub(D) ChooseFile(D, Web & "index.htm")).Finish("SaveFileNameF")
             PressToolbar(F, 10)
             Assert.Equal(0, Answers.Unused)
         End Using

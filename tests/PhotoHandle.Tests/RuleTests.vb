@@ -168,7 +168,7 @@ Public Class RuleTests
                     Sub(D)
                         Log = CType(D, BornF).ListBox1.Items.Cast(Of String).ToArray()
                         D.Close()
-                    End Sub)
+                    End Sub, Function(D) CType(D, BornF).Button1.Enabled)
             PressToolbar(F, 3)
             Assert.Equal(0, Answers.Unused)
         End Using
@@ -176,6 +176,62 @@ Public Class RuleTests
         Assert.Contains("**要保存文件中发现有文件已存在,放弃处理图片", Log)
         Assert.Equal(KeptBytes, File.ReadAllBytes(Kept))
     End Sub
+
+    <Fact>
+    Public Sub ProcessingPausesAfterThePictureAtHandAndContinuesWithTheNext()
+        Dim Out As String = StartSlowProcessing()
+        Dim Paused As String = Nothing
+        Using Answers As ModalAnswers = (New ModalAnswers()).Message(DialogResult.Yes) _
+                .Reply("BornF", Sub(D) CType(D, BornF).Button2.PerformClick(), AddressOf AtFirstPicture) _
+                .Reply("BornF",
+                    Sub(D)
+                        Paused = CType(D, BornF).Label1.Text
+                        CType(D, BornF).Button2.PerformClick()
+                    End Sub, Function(D) CType(D, BornF).Button2.Text = "继 续") _
+                .Message(DialogResult.OK).Finish("BornF")
+            PressToolbar(F, 3)
+            Assert.Equal(0, Answers.Unused)
+        End Using
+
+        Assert.Equal("暂停处理图片,己处理1张图片,共要处理3张图片!", Paused)
+        Assert.Equal(3, Directory.GetFiles(Out).Length)
+    End Sub
+
+    <Fact>
+    Public Sub ProcessingStopsAfterThePictureAtHand()
+        Dim Out As String = StartSlowProcessing()
+        Dim Stopped As String = Nothing
+        Using Answers As ModalAnswers = (New ModalAnswers()).Message(DialogResult.Yes) _
+                .Reply("BornF", Sub(D) CType(D, BornF).Button3.PerformClick(), AddressOf AtFirstPicture) _
+                .Reply("BornF",
+                    Sub(D)
+                        Stopped = CType(D, BornF).Label1.Text
+                        D.Close()
+                    End Sub, Function(D) CType(D, BornF).Button1.Enabled)
+            PressToolbar(F, 3)
+            Assert.Equal(0, Answers.Unused)
+        End Using
+
+        Assert.Equal("停止处理图片,己处理1张图片,共要处理3张图片!", Stopped)
+        Assert.Equal(1, Directory.GetFiles(Out).Length)
+    End Sub
+
+    ''' <summary>
+    ''' Three pictures to emboss into another folder, which takes long enough to press a button.
+    ''' </summary>
+    Private Function StartSlowProcessing() As String
+        Dim Folder As String = NewFolder(), Out As String = NewFolder()
+        F = StartForm()
+        AddFiles(F, {"p1.jpg", "p2.jpg", "p3.jpg"}.Select(Function(N) MakePicture(Folder, N, 120, 90, Color.Red)).ToArray())
+        F.RBEffect6.Checked = True
+        F.TBPath2.Text = Out
+        F.CBAnotSPic.Checked = True
+        Return Out
+    End Function
+
+    Private Shared Function AtFirstPicture(ByVal D As Form) As Boolean
+        Return CType(D, BornF).Label1.Text = "正在处理并保存图片(0/3)..."
+    End Function
 
     <Fact>
     Public Sub ProcessingThenWritesThePagesOfTheSavedPictures()
@@ -190,7 +246,7 @@ Public Class RuleTests
 
         Using Answers As ModalAnswers = (New ModalAnswers()).Message(DialogResult.Yes) _
                 .Reply("DialogForm", Sub(D) ChooseFile(D, Web & "index.htm")).Message(DialogResult.OK) _
-                .Reply("BornF", Sub(D) D.Close())
+                .Finish("BornF")
             PressToolbar(F, 3)
             Assert.Equal(0, Answers.Unused)
         End Using
@@ -206,7 +262,7 @@ Public Class RuleTests
         F = StartForm()
         AddFiles(F, MakePicture(Folder, "x.jpg", 8, 8, Color.Red), MakePicture(Other, "y.jpg", 8, 8, Color.Red))
 
-        Using Answers As ModalAnswers = (New ModalAnswers()).Message(DialogResult.Yes).Reply("SaveFileNameF", Sub(D) D.Close())
+        Using Answers As ModalAnswers = (New ModalAnswers()).Message(DialogResult.Yes).Finish("SaveFileNameF")
             F.BNewName.PerformClick()
             Assert.Equal({"提示", "重命名"}, Answers.Captions)
         End Using
@@ -224,7 +280,7 @@ Public Class RuleTests
         CallPrivate(F, "TBText_Validating", F.TBText, New System.ComponentModel.CancelEventArgs())
 
         Using Answers As ModalAnswers = (New ModalAnswers()).Message(DialogResult.Yes).Message(DialogResult.No) _
-                .Reply("SaveFileNameF", Sub(D) D.Close())
+                .Finish("SaveFileNameF")
             F.BNewName.PerformClick()
             Assert.Equal(0, Answers.Unused)
         End Using
