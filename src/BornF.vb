@@ -439,20 +439,20 @@ Public Class BornF
 
     '----  进度处理:
     Private Sub Prog1(ByVal TypeI As Integer, ByVal ProgInte As Integer)
-        ProgressBar2.Value = ProgInte
+        SetBar(ProgressBar2, ProgInte)
         AllProg(1, ProgInte)
     End Sub
 
     Private Sub Prog2(ByVal TypeI As Integer, ByVal ProgInte As Integer)
         ' The per-image bar tops out at 98. Its value divided by the file count is one file's
         ' share of the image weight.
-        ProgressBar2.Value = ProgInte * 0.98
+        SetBar(ProgressBar2, ProgInte * 0.98)
         AllProg(2, ProgressBar2.Value / HFileL.Length())
     End Sub
 
     Private Sub Prog3(ByVal TypeI As Integer, ByVal ProgInte As Integer)
         ' The first 4 points are used by the template check, so the web bar runs from 4 to 100.
-        ProgressBar2.Value = ProgInte * 0.96 + 4
+        SetBar(ProgressBar2, ProgInte * 0.96 + 4)
         AllProg(3, ProgressBar2.Value / HFileL.Length())
     End Sub
 
@@ -461,13 +461,13 @@ Public Class BornF
             Case 1
                 ' The ProgressBar maximum is left at its default of 100, so every value set here
                 ' has to stay between 0 and 100.
-                ProgressBar1.Value = AllProg1 + ProgInte * ProgInte1 * 0.01
+                SetBar(ProgressBar1, AllProg1 + ProgInte * ProgInte1 * 0.01)
 
             Case 2
-                ProgressBar1.Value = AllProg1 + ProgInte * ProgInte2 * 0.01
+                SetBar(ProgressBar1, AllProg1 + ProgInte * ProgInte2 * 0.01)
 
             Case 3
-                ProgressBar1.Value = AllProg1 + ProgInte * ProgInte3 * 0.01
+                SetBar(ProgressBar1, AllProg1 + ProgInte * ProgInte3 * 0.01)
 
             Case 4
                 Label1.Text = "用户放弃处理图片"
@@ -483,6 +483,13 @@ Public Class BornF
         ' All work runs on the UI thread. DoEvents repaints the window and lets the pause and stop
         ' clicks run during processing.
         Application.DoEvents()
+    End Sub
+
+    Private Sub SetBar(ByVal Bar As ProgressBar, ByVal Value As Integer)
+        ' Mono's ProgressBar repaints at once each time Value is set, even to the same value, and
+        ' its DoEvents then waits for the X events of that repaint: after a click on pause or stop
+        ' the rest of a large picture took minutes. Windows repaints only on a change.
+        If Bar.Value <> Value Then Bar.Value = Value
     End Sub
 
     Private Sub ListBoxL()

@@ -217,12 +217,14 @@ Public Class RuleTests
     End Sub
 
     ''' <summary>
-    ''' Three pictures to emboss into another folder, which takes long enough to press a button.
+    ''' Three pictures to emboss into another folder. The first is as large as a photo, so that it
+    ''' is still at hand when ModalAnswers' clock next ticks and presses the button: small ones
+    ''' were all done between two ticks, the press never came and the test waited for ever.
     ''' </summary>
     Private Function StartSlowProcessing() As String
         Dim Folder As String = NewFolder(), Out As String = NewFolder()
         F = StartForm()
-        AddFiles(F, {"p1.jpg", "p2.jpg", "p3.jpg"}.Select(Function(N) MakePicture(Folder, N, 120, 90, Color.Red)).ToArray())
+        AddFiles(F, {"p1.jpg", "p2.jpg", "p3.jpg"}.Select(Function(N, I) MakePicture(Folder, N, If(I = 0, 2000, 120), If(I = 0, 1500, 90), Color.Red)).ToArray())
         F.RBEffect6.Checked = True
         F.TBPath2.Text = Out
         F.CBAnotSPic.Checked = True
