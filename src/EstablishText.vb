@@ -82,8 +82,9 @@ Public Class EstablishText
         ' The last item of CBStyle is always the custom entry; saved styles sit at indices 0 to
         ' Count-2. OpenStyle runs first so that this entry ends up last.
         CBStyle.SelectedIndex = CBStyle.Items.Count - 1
-        ' The preview starts with the font dialog's font so the two agree.
-        Label2.Font = FontDialog1.Font
+        ' The preview starts with the font dialog's font so the two agree. It takes a copy: Mono's
+        ' FontDialog disposes the Font it holds whenever its choice changes.
+        Label2.Font = New Font(FontDialog1.Font, FontDialog1.Font.Style)
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
@@ -124,7 +125,7 @@ Public Class EstablishText
 
     Private Sub BFont_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BFont.Click
         If FontDialog1.ShowDialog = DialogResult.OK Then
-            Label2.Font = FontDialog1.Font
+            Label2.Font = New Font(FontDialog1.Font, FontDialog1.Font.Style)
             Me.Text = FontDialog1.Font.Size.ToString
         End If
     End Sub

@@ -522,7 +522,8 @@ Partial Public Class Form1
 
     Private Sub TBPath1_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles TBPath1.Validating
         ' The stored path changes only to an existing file. Empty or missing entries revert the
-        ' box to the stored path.
+        ' box to the stored path. Mono's Form.Close validates disabled boxes too; Windows never.
+        If Not TBPath1.Enabled Then Exit Sub
         If Trim(TBPath1.Text) = "" Then
             MessageBox.Show("不可以插入空图片,请选择插入图片!", "提示", MessageBoxButtons.OK, MessageBoxIcon.Error)
             TBPath1.Text = CPerson.MyInPicT.PicPath

@@ -260,7 +260,8 @@ Partial Public Class Form1
 
     Private Sub TBPath2_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles TBPath2.Validating
         ' An empty path is refused by putting back the last accepted NewPath. A valid path is
-        ' stored trimmed.
+        ' stored trimmed. Mono's Form.Close validates disabled boxes too; Windows never.
+        If Not TBPath2.Enabled Then Exit Sub
         If Trim(TBPath2.Text) = "" Then
             MessageBox.Show("请不要指定空另存路径!", "提示", MessageBoxButtons.OK, MessageBoxIcon.Error)
             TBPath2.Text = MyPHEstablish.NewPath

@@ -183,6 +183,19 @@ Partial Public Class Form1
         MenuItem11.PerformClick()
     End Sub
 
+    Private Sub ListView1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ListView1.MouseDown
+        ' 插入 inserts at the focused row. Windows focuses the row under a right click, selected or
+        ' not; Mono only a row that was not selected yet.
+        Dim Row As ListViewItem = ListView1.GetItemAt(e.X, e.Y)
+        If e.Button = MouseButtons.Right And Not Row Is Nothing Then Row.Focused = True
+    End Sub
+
+    Private Sub ListView1_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ListView1.KeyUp
+        ' Mono raises SelectedIndexChanged for an arrow key before it moves the focus, so the
+        ' focused row's picture is looked at again once the key is up; Windows already shows it.
+        ListView1_SelectedIndexChanged(sender, e)
+    End Sub
+
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         '拖动
         TimeInt += 1

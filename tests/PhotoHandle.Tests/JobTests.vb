@@ -62,15 +62,21 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J4_InsertPutsPicturesAtTheFocusedRow()
+    Public Sub J4_InsertPutsPicturesAtTheRowRightClicked()
         Dim Folder As String = NewFolder()
+        Dim C As String = MakePicture(Folder, "c.jpg", 8, 8, Color.Red), D As String = MakePicture(Folder, "d.jpg", 8, 8, Color.Red)
         F = StartForm()
+        ' The added rows stay selected with none focused; the right click is on the second.
         AddFiles(F, MakePicture(Folder, "a.jpg", 8, 8, Color.Red), MakePicture(Folder, "b.jpg", 8, 8, Color.Red))
-        SelectRow(F, 1)
+        Dim Row As Rectangle = F.ListView1.Items(1).Bounds
+        CallPrivate(F, "ListView1_MouseDown", F.ListView1, New MouseEventArgs(MouseButtons.Right, 1, Row.X + 5, Row.Y + 2, 0))
 
-        CallPrivate(F, "InsertFileS", New String() {MakePicture(Folder, "c.jpg", 8, 8, Color.Red)}, F.ListView1.FocusedItem.Index)
+        Using Answers As ModalAnswers = (New ModalAnswers()).Reply("DialogForm", Sub(Dialog) ChooseFile(Dialog, """" & C & """ """ & D & """"))
+            F.MenuItem5.PerformClick()
+            Assert.Equal(0, Answers.Unused)
+        End Using
 
-        Assert.Equal({"1a.jpg", "2c.jpg", "3b.jpg"}, RowNames(F))
+        Assert.Equal({"1a.jpg", "2c.jpg", "3d.jpg", "4b.jpg"}, RowNames(F))
         Assert.True(F.ListView1.Items(1).Selected)
     End Sub
 
@@ -154,6 +160,17 @@ Public Class JobTests
 
         F.ListView1.Items(0).Selected = True
         Assert.Equal("选中2个文件,1个JPG文件,1个GIF文件", F.StatusBarPanel3.Text)
+
+        ' The arrow keys move the picture with the focused row: down, down, up.
+        AddFiles(F, MakePicture(Folder, "c.bmp", 20, 10, Color.Green))
+        SelectRow(F, 0)
+        Dim Shown As New List(Of Size)
+        For Each Key As Keys In {Keys.Down, Keys.Down, Keys.Up}
+            F.ListView1.PreProcessMessage(Message.Create(F.ListView1.Handle, &H100, New IntPtr(Key), IntPtr.Zero))
+            CallPrivate(F.ListView1, "OnKeyUp", New KeyEventArgs(Key))
+            Shown.Add(F.PictureBox1.Image.Size)
+        Next
+        Assert.Equal({New Size(40, 30), New Size(20, 10), New Size(40, 30)}, Shown)
     End Sub
 
     <Fact>
@@ -237,14 +254,27 @@ Public Class JobTests
         AddFiles(F, MakePicture(NewFolder(), "a.jpg", 8, 8, Color.Red))
         F.CBInText.Checked = True
 
+        Dim Chosen As String = Nothing, FirstPreview As Font = Nothing, Preview As Font = Nothing
         Using Answers As ModalAnswers = (New ModalAnswers()).Reply("EstablishText",
             Sub(D)
                 Dim E As EstablishText = CType(D, EstablishText)
                 E.TextBox1.Text = "图-"
                 E.TextBox1.SelectionStart = 2
                 E.Button2.PerformClick()
+                FirstPreview = E.Label2.Font
+                E.BFont.PerformClick()
+                Preview = E.Label2.Font
                 E.BSStyle.PerformClick()
                 E.BuOK.PerformClick()
+            End Sub).Reply("DialogForm",
+            Sub(D)
+                ' Another family, in bold: the lists are of families, styles and sizes.
+                Dim Lists As IEnumerable(Of ListBox) = D.Controls.OfType(Of ListBox)()
+                Dim Families As ListBox = Lists.First(Function(L) Not L.Items.Contains("Bold") And Not IsNumeric(L.Items(0)))
+                Families.SelectedIndex = If(Families.SelectedIndex = 0, 1, 0)
+                Chosen = Families.GetItemText(Families.SelectedItem)
+                Lists.First(Function(L) L.Items.Contains("Bold")).SelectedItem = "Bold"
+                D.Controls.OfType(Of Button)().First(Function(B) B.Text = "OK").PerformClick()
             End Sub)
             F.BEstablish.PerformClick()
             Assert.Equal(0, Answers.Unused)
@@ -253,6 +283,11 @@ Public Class JobTests
         Assert.Equal("图-&<文件名>&", F.TBText.Text)
         Assert.Equal("图-a", F.ListView1.Items(0).SubItems(2).Text)
         Assert.Equal({"图-&<文件名>&"}, File.ReadAllLines(CPerson.MyDir & CPerson.StyleFN))
+        ' The preview's fonts can still be drawn after the dialog changed its own, and the chosen
+        ' one is the insert text's.
+        Assert.True(FirstPreview.GetHeight() > 0)
+        Assert.Equal({Chosen, "True"}, {Preview.Name, Preview.Bold.ToString()})
+        Assert.Equal({Chosen, "True"}, {CPerson.MyInTextT.TextFont.Name, CPerson.MyInTextT.TextFont.Bold.ToString()})
     End Sub
 
     <Fact>
@@ -454,15 +489,17 @@ Public Class JobTests
         F = StartForm()
         F.NUDPicSize1.Value = 42
 
+        ' Only the question is asked, with both path boxes empty and off as on a first start.
         Using Answers As New ModalAnswers(DialogResult.No)
             F.Close()
-            Assert.Contains("提示", Answers.Captions)
+            Assert.Equal({"提示"}, Answers.Captions)
         End Using
         Assert.True(F.Visible)
         Assert.False(File.Exists(Install))
 
         Using Answers As New ModalAnswers(DialogResult.Yes)
             F.Close()
+            Assert.Equal({"提示"}, Answers.Captions)
         End Using
         Assert.False(F.Visible)
         Assert.Contains("PicComp=42", File.ReadAllLines(Install))
