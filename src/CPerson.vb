@@ -1284,7 +1284,8 @@ Module CPerson
 
             Select Case Wstr
                 Case "<"
-                    Wstr = WebStr.Substring(OZL, 4)
+                    ' Mid stops at the end of the text, where Substring would throw.
+                    Wstr = Mid(WebStr, OZL + 1, 4)
                     If Wstr = "<!--" Then
                         SlineInt -= 1
                         I = AnalysisWebText2(WebStr, OZL, LineInt, SlineInt, EroStr, IsOK, ReturnType, CodeP)
@@ -1311,7 +1312,7 @@ Module CPerson
                         End Select
                     End If
                 Case Chr(13)
-                    Wstr = WebStr.Substring(OZL, 2)
+                    Wstr = Mid(WebStr, OZL + 1, 2)
                     If Wstr = Chr(13) & Chr(10) Then
                         ' CR LF is consumed as one step, so LineInt counts lines and SlineInt
                         ' restarts at column 0.
@@ -1408,7 +1409,8 @@ Module CPerson
 
         '######################################################
         Dim LoopNS As String = ReturnType.NameS '循环符的名字
-        While IsOverBun
+        ' An opening tag at the very end leaves nothing to scan, and the loop is reported open.
+        While IsOverBun And StartL < WebStr.Length
 
             Wstr = WebStr.Substring(StartL, 1)
             ELD = 1
@@ -1416,7 +1418,8 @@ Module CPerson
 
             Select Case Wstr
                 Case "<"
-                    Wstr = WebStr.Substring(StartL, 4)
+                    ' Mid stops at the end of the text, where Substring would throw.
+                    Wstr = Mid(WebStr, StartL + 1, 4)
                     If Wstr = "<!--" Then
                         SlineInt -= 1
                         ' Nested comments, nested loops included, are consumed whole by the
@@ -1447,14 +1450,14 @@ Module CPerson
                         End Select
                     End If
                 Case Chr(13)
-                    Wstr = WebStr.Substring(StartL, 2)
+                    Wstr = Mid(WebStr, StartL + 1, 2)
                     If Wstr = Chr(13) & Chr(10) Then
                         ELD = 2
                         LineInt += 1
                         SlineInt = 0
                     End If
                 Case Chr(10)
-                    Wstr = WebStr.Substring(StartL, 2)
+                    Wstr = Mid(WebStr, StartL + 1, 2)
             End Select
 
             StartL += ELD
@@ -2683,7 +2686,9 @@ Module CPerson
     '==============================================================
     Public Sub SetInStall(ByVal InstallN As String, ByVal InstallStr As String)
         ' Unknown names are ignored, and numeric settings are applied only when the value is
-        ' numeric, so a damaged line leaves the current value in place.
+        ' numeric, so a damaged line leaves the current value in place. A replacement character is
+        ' never empty: one that reads empty was a space, which ReaderInstallFile trimmed away.
+        If InstallN.StartsWith("IllegText") And InstallStr = "" Then InstallStr = " "
         Select Case InstallN
             Case "PicSize"
                 If IsNumeric(InstallStr) Then MyPicSizeT.PicSize = CInt(InstallStr)

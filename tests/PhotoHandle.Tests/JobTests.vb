@@ -460,6 +460,7 @@ Public Class JobTests
         F.CBInText.Checked = True
         F.RBResultInT3.Checked = True
         F.CBNewName.Checked = True
+        CPerson.MyNewFNameT.IllegText3 = " "c
         Using Answers As ModalAnswers = (New ModalAnswers()).Reply("DialogForm", Sub(D) ChooseFile(D, Settings))
             PressToolbar(F, 7)
         End Using
@@ -471,6 +472,7 @@ Public Class JobTests
         F.CBInText.Checked = False
         F.RBResultInT1.Checked = True
         F.CBNewName.Checked = False
+        CPerson.MyNewFNameT.IllegText3 = ":"c
         Using Answers As ModalAnswers = (New ModalAnswers()).Reply("DialogForm", Sub(D) ChooseFile(D, Settings))
             PressToolbar(F, 8)
         End Using
@@ -478,6 +480,7 @@ Public Class JobTests
         Assert.Equal("导入配置文件完成!", F.StatusBarPanel5.Text)
         Assert.True(F.RBPicSize3.Checked And F.RBEffect6.Checked And F.CBInText.Checked And F.RBResultInT3.Checked And F.CBNewName.Checked)
         Assert.Equal(640D, F.NUDPicSize2.Value)
+        Assert.Equal(" "c, CPerson.MyNewFNameT.IllegText3)
         Dim Again As String = NewFolder() & "again.phia"
         CPerson.WriterInstallFile(Again)
         Assert.Equal(Exported, File.ReadAllText(Again))

@@ -18,6 +18,8 @@ Public Class RuleTests
         Assert.False(CPerson.AnalysisWebText("<!-- 图片循环 --><!-- /图片循环 -->", Errors, Code))
         Assert.False(CPerson.AnalysisWebText("<!-- 图片循环 图片数量=0 循环数量=1 --><!-- /图片循环 -->", Errors, Code))
         Assert.False(CPerson.AnalysisWebText(PictureLoop & PictureLoop.Replace("图片数量=2", "图片数量=3"), Errors, Code))
+        Assert.False(CPerson.AnalysisWebText("<p>x</p>" & vbCrLf & "<!-- 图片循环 图片数量=2 循环数量=1 -->", Errors, Code))
+        Assert.Contains("无法找到 <图片循环> 的循环结束符", Errors)
 
         Assert.True(CPerson.AnalysisWebText("<!-- 图片宽度01 -->" & vbCrLf & PictureLoop, Errors, Code))
         Assert.Contains("循环之外", Errors)
