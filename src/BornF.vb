@@ -487,8 +487,9 @@ Public Class BornF
 
     Private Sub SetBar(ByVal Bar As ProgressBar, ByVal Value As Integer)
         ' Mono's ProgressBar repaints at once each time Value is set, even to the same value, and
-        ' its DoEvents then waits for the X events of that repaint: after a click on pause or stop
-        ' the rest of a large picture took minutes. Windows repaints only on a change.
+        ' Mono's DoEvents then waits 15 ms for a message that the repaint's X events never bring:
+        ' after a click on pause or stop a large picture took minutes. Windows repaints only on a
+        ' change.
         If Bar.Value <> Value Then Bar.Value = Value
     End Sub
 
