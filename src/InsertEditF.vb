@@ -19,4 +19,15 @@ Public Class InsertEditF
             Text = "插入图片值"
         End If
     End Sub
+
+    Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
+        ' Mono's NumericUpDown ignores the first number typed after EndInit or a validation has
+        ' rewritten its text unchanged (its ChangingText flag stays set), so Value would keep the
+        ' old number: the text is committed here. On Windows Value already holds it.
+        If Type.GetType("Mono.Runtime") Is Nothing Then Exit Sub
+        For Each N As NumericUpDown In New NumericUpDown() {NumericUpDown1, NumericUpDown2}
+            Dim V As Decimal
+            If Decimal.TryParse(N.Text, V) Then N.Value = Math.Max(N.Minimum, Math.Min(N.Maximum, V))
+        Next
+    End Sub
 End Class
