@@ -27,6 +27,33 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Public Sub PictureLoopTagTakesTheNumberTypedOverTheOldOne()
+        Dim Editor As New EstablishWeb
+        Editor.Show()
+        Application.DoEvents()
+        Editor.TextBox1.SelectionStart = Editor.TextBox1.Text.Length
+
+        Using Answers As ModalAnswers = (New ModalAnswers()).Reply("InsertEditF",
+            Sub(D)
+                ' 循环数量 is selected and 3 is typed over its 0, as a key press reaches the box.
+                Dim Box As TextBox = CType(D, InsertEditF).NumericUpDown2.Controls.OfType(Of TextBox)().First()
+                Box.Focus()
+                Box.SelectAll()
+                CallPrivate(Box, "WndProc", Message.Create(Box.Handle, &H102, New IntPtr(AscW("3"c)), IntPtr.Zero))
+                CType(D, InsertEditF).Button1.PerformClick()
+            End Sub)
+            Editor.Button1.PerformClick()
+            Assert.Equal(0, Answers.Unused)
+        End Using
+        Assert.Contains("<!-- 图片循环 图片数量=1 循环数量=3 -->", Editor.TextBox1.Text)
+
+        Using Answers As ModalAnswers = (New ModalAnswers()).Message(DialogResult.No)
+            Editor.Close()
+        End Using
+        Editor.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub FileNamesRefuseTheNineWindowsCharactersAndFoldersEndWithOneSeparator()
         For Each C As Char In "\/:*?""<>|"
             Assert.True(CPerson.IFStr("a" & C & "b"), C)
