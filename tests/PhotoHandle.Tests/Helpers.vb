@@ -199,18 +199,28 @@ Public Class ModalAnswers
 End Class
 
 ''' <summary>
-''' Each test starts from a first start's settings and closes the main window it opened.
+''' Each test starts from a first start's settings and closes the main window it opened. An
+''' exception that a handler of the program lets out fails the test: without a handler of its own,
+''' Mono would show its exception dialog, which nothing answers, and the test would hang.
 ''' </summary>
 Public MustInherit Class ProgramTest
     Implements IDisposable
 
     Protected F As Form1
+    Private ReadOnly Thrown As New List(Of Exception)
 
     Protected Sub New()
         ResetProgram()
+        AddHandler Application.ThreadException, AddressOf KeepThrown
+    End Sub
+
+    Private Sub KeepThrown(ByVal sender As Object, ByVal e As Threading.ThreadExceptionEventArgs)
+        Thrown.Add(e.Exception)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If F IsNot Nothing AndAlso Not F.IsDisposed Then CloseForm(F)
+        RemoveHandler Application.ThreadException, AddressOf KeepThrown
+        Assert.Empty(Thrown)
     End Sub
 End Class
