@@ -127,6 +127,12 @@ Public Class EstablishText
         If FontDialog1.ShowDialog = DialogResult.OK Then
             Label2.Font = New Font(FontDialog1.Font, FontDialog1.Font.Style)
             Me.Text = FontDialog1.Font.Size.ToString
+        ElseIf Not Type.GetType("Mono.Runtime") Is Nothing Then
+            ' Mono's FontDialog takes each pick in its lists at once and keeps it after Cancel;
+            ' Windows keeps its Font until OK. It gets back the preview's font, twice, as in
+            ' Form1's BEstablish_Click.
+            FontDialog1.Font = Label2.Font
+            FontDialog1.Font = Label2.Font
         End If
     End Sub
 

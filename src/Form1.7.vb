@@ -656,6 +656,9 @@ Partial Public Class Form1
         With OForm
             .TextBox1.Text = CPerson.MyInTextT.InText
             .FontDialog1.Font = CPerson.MyInTextT.TextFont
+            ' Mono's FontDialog rounds the size of a Font it is given (10.5 to 10) unless its size
+            ' list already shows that size: given twice, it keeps the font as Windows' does.
+            If Not Type.GetType("Mono.Runtime") Is Nothing Then .FontDialog1.Font = CPerson.MyInTextT.TextFont
             .Label2.ForeColor = CPerson.MyInTextT.TextColor
             .LRColor.BackColor = CPerson.MyInTextT.RectColor
             If .ShowDialog = MsgBoxResult.Ok Then

@@ -54,6 +54,32 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Public Sub AFontChoiceCancelledInTheTextEditorIsNotTaken()
+        F = StartForm()
+        F.CBInText.Checked = True
+        Dim Before As Font = CPerson.MyInTextT.TextFont
+
+        Using Answers As ModalAnswers = (New ModalAnswers()).Reply("EstablishText",
+            Sub(D)
+                CType(D, EstablishText).BFont.PerformClick()
+                CType(D, EstablishText).BuOK.PerformClick()
+            End Sub).Reply("DialogForm",
+            Sub(D)
+                ' Bold and another size are picked in the lists, then the choice is cancelled.
+                Dim Lists As IEnumerable(Of ListBox) = D.Controls.OfType(Of ListBox)()
+                Lists.First(Function(L) L.Items.Contains("Bold")).SelectedItem = "Bold"
+                Dim Sizes As ListBox = Lists.First(Function(L) IsNumeric(L.Items(0)))
+                Sizes.SelectedIndex = If(Sizes.SelectedIndex = 0, 1, 0)
+                D.Controls.OfType(Of Button)().First(Function(B) B.Text = "Cancel").PerformClick()
+            End Sub)
+            F.BEstablish.PerformClick()
+            Assert.Equal(0, Answers.Unused)
+        End Using
+        ' 确定 keeps the font the editor opened with, the first start's 10.5 points among it.
+        Assert.Equal(Before, CPerson.MyInTextT.TextFont)
+    End Sub
+
+    <Fact>
     Public Sub FileNamesRefuseTheNineWindowsCharactersAndFoldersEndWithOneSeparator()
         For Each C As Char In "\/:*?""<>|"
             Assert.True(CPerson.IFStr("a" & C & "b"), C)
