@@ -40,10 +40,10 @@ Module Helpers
     End Function
 
     ''' <summary>
-    ''' Closes a form a test leaves open, agreeing to whatever it asks.
+    ''' Closes a form a test leaves open, giving Answer (Yes unless told) to whatever it asks.
     ''' </summary>
-    Public Sub CloseForm(ByVal F As Form)
-        Using A As New ModalAnswers(DialogResult.Yes)
+    Public Sub CloseForm(ByVal F As Form, Optional ByVal Answer As DialogResult = DialogResult.Yes)
+        Using A As New ModalAnswers(Answer)
             F.Close()
         End Using
         F.Dispose()

@@ -444,10 +444,7 @@ Public Class JobTests
         CallPrivate(Editor, "Analysis_Click", Editor.Analysis, EventArgs.Empty)
         Assert.Equal("代码没有任何错误!", Editor.Label1.Text)
 
-        Using Answers As ModalAnswers = (New ModalAnswers()).Message(DialogResult.No)
-            Editor.Close()
-        End Using
-        Editor.Dispose()
+        CloseForm(Editor, DialogResult.No)
     End Sub
 
     <Fact>

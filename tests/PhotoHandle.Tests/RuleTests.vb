@@ -47,10 +47,7 @@ Public Class RuleTests
         End Using
         Assert.Contains("<!-- 图片循环 图片数量=1 循环数量=3 -->", Editor.TextBox1.Text)
 
-        Using Answers As ModalAnswers = (New ModalAnswers()).Message(DialogResult.No)
-            Editor.Close()
-        End Using
-        Editor.Dispose()
+        CloseForm(Editor, DialogResult.No)
     End Sub
 
     <Fact>
