@@ -173,7 +173,7 @@ Public Class BornF
                 If HFileL(RFS).IsRF = False Then
                     RFT = Nothing
                     TFNAME = (HFileL(RFS).NewPName & HFileL(RFS).NewFName).ToUpper
-                    LFNAME = Path.GetFileNameWithoutExtension(TFNAME)
+                    LFNAME = Path.GetFileNameWithoutExtension(HFileL(RFS).NewFName)
                     For LFILEEE = RFS + 1 To HFileL.Length() - 1
                         If TFNAME = (HFileL(LFILEEE).NewPName & HFileL(LFILEEE).NewFName).ToUpper Then
                             HFileL(LFILEEE).IsRF = True
@@ -192,7 +192,7 @@ Public Class BornF
                             Else
                                 ' This grows the group by one slot for the new match.
                                 ReDim Preserve RFT.LVIndex(RFT.LVIndex.Length())
-                                ReDim Preserve RFT.NewFName(RFT.LVIndex.Length())
+                                ReDim Preserve RFT.NewFName(RFT.LVIndex.Length() - 1)
                                 RFT.LVIndex(RFT.LVIndex.Length() - 1) = LFILEEE
                                 RFT.NewFName(RFT.LVIndex.Length() - 1) = LFNAME
                             End If
@@ -352,6 +352,7 @@ Public Class BornF
                 ' The size of the saved image is kept in HFileL, which is passed to SaveWebFile.
                 HFileL(Ib).ImageW = TImage.Width
                 HFileL(Ib).ImageH = TImage.Height
+                TImage.Dispose()
                 ListBox1.Items.Add("文件处理完成并保存")
                 SaveOKI += 1
             Catch er As Exception

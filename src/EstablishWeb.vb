@@ -32,7 +32,10 @@ Public Class EstablishWeb
         End Try
     End Function
 
-    Private Sub SaveFileTo(ByVal FName As String)
+    ''' <summary>
+    ''' Returns True only when the template was written.
+    ''' </summary>
+    Private Function SaveFileTo(ByVal FName As String) As Boolean
         Dim lFileAttributes As IO.FileAttributes
         Dim lbSetAttributes As Boolean = False
         Try
@@ -41,17 +44,16 @@ Public Class EstablishWeb
                 ' Obtain the file's original attributes.
                 lFileAttributes = IO.File.GetAttributes(FName)
 
-                ' Select Case compares the whole attribute value, so these branches match only
-                ' when the file has exactly Directory or exactly ReadOnly set. Any combined flags
-                ' fall through to the write.
-                Select Case lFileAttributes
+                ' Each branch tests its own flag, so a read-only file that also has other flags,
+                ' such as Archive, is still made writable.
+                Select Case True
                     ' See if the file's attributes indicate it is a sub-directory.
-                    Case IO.FileAttributes.Directory
+                    Case (lFileAttributes And IO.FileAttributes.Directory) = IO.FileAttributes.Directory
                         MessageBox.Show("请将""" & FName & """文件夹删除或改变,否则无法保存样式", "错误提示", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                        Exit Sub
+                        Exit Function
 
                         ' See if the file's attributes indicate it is read-only.
-                    Case IO.FileAttributes.ReadOnly
+                    Case (lFileAttributes And IO.FileAttributes.ReadOnly) = IO.FileAttributes.ReadOnly
 
                         ' Temporarily remove the file's read-only attribute.
                         IO.File.SetAttributes(FName, IO.FileAttributes.Archive)
@@ -68,6 +70,7 @@ Public Class EstablishWeb
             Dim sw As New System.IO.StreamWriter(FName, False, System.Text.Encoding.Default)
             sw.Write(Me.TextBox1.Text)
             sw.Close()
+            SaveFileTo = True
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, "错误提示", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -79,7 +82,7 @@ Public Class EstablishWeb
             ' Restore the file's original attributes.
             IO.File.SetAttributes(FName, lFileAttributes)
         End If
-    End Sub
+    End Function
 
     Private Sub EstablishWeb_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         '打开文件
@@ -104,9 +107,12 @@ Public Class EstablishWeb
 
         If InsertEdit.ShowDialog() = DialogResult.OK Then
             ' The loop tag is inserted as an opening and closing pair with an empty line between
-            ' them.
-            InText(Me.TextBox1, "<!-- 图片循环 图片数量=" & InsertEdit.NumericUpDown1.Value & " 循环数量=" & InsertEdit.NumericUpDown2.Value & " -->" & vbNewLine & vbNewLine & "<!-- /图片循环 -->", 29)
+            ' them. The caret goes to that line: 27 characters of the opening tag and its line
+            ' end, besides the two numbers.
+            InText(Me.TextBox1, "<!-- 图片循环 图片数量=" & InsertEdit.NumericUpDown1.Value & " 循环数量=" & InsertEdit.NumericUpDown2.Value & " -->" & vbNewLine & vbNewLine & "<!-- /图片循环 -->", _
+                   27 + CStr(InsertEdit.NumericUpDown1.Value).Length + CStr(InsertEdit.NumericUpDown2.Value).Length)
         End If
+        InsertEdit.Dispose()
 
     End Sub
 
@@ -119,6 +125,7 @@ Public Class EstablishWeb
             ' while 12 and 123 stay as they are.
             InText(Me.TextBox1, "<!-- 图片路径" & InsertEdit.NumericUpDown1.Value.ToString("00") & " -->", -1)
         End If
+        InsertEdit.Dispose()
     End Sub
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
@@ -128,6 +135,7 @@ Public Class EstablishWeb
         If InsertEdit.ShowDialog = DialogResult.OK Then
             InText(Me.TextBox1, "<!-- 图片文件名" & InsertEdit.NumericUpDown1.Value.ToString("00") & " -->", -1)
         End If
+        InsertEdit.Dispose()
 
     End Sub
 
@@ -137,6 +145,7 @@ Public Class EstablishWeb
         If InsertEdit.ShowDialog = DialogResult.OK Then
             InText(Me.TextBox1, "<!-- 图片文件夹" & InsertEdit.NumericUpDown1.Value.ToString("00") & " -->", -1)
         End If
+        InsertEdit.Dispose()
     End Sub
 
     Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
@@ -145,6 +154,7 @@ Public Class EstablishWeb
         If InsertEdit.ShowDialog = DialogResult.OK Then
             InText(Me.TextBox1, "<!-- 图片扩展名" & InsertEdit.NumericUpDown1.Value.ToString("00") & " -->", -1)
         End If
+        InsertEdit.Dispose()
     End Sub
 
     Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
@@ -153,6 +163,7 @@ Public Class EstablishWeb
         If InsertEdit.ShowDialog = DialogResult.OK Then
             InText(Me.TextBox1, "<!-- 图片类型" & InsertEdit.NumericUpDown1.Value.ToString("00") & " -->", -1)
         End If
+        InsertEdit.Dispose()
     End Sub
 
     Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
@@ -161,6 +172,7 @@ Public Class EstablishWeb
         If InsertEdit.ShowDialog = DialogResult.OK Then
             InText(Me.TextBox1, "<!-- 图片高度" & InsertEdit.NumericUpDown1.Value.ToString("00") & " -->", -1)
         End If
+        InsertEdit.Dispose()
     End Sub
 
     Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button8.Click
@@ -169,6 +181,7 @@ Public Class EstablishWeb
         If InsertEdit.ShowDialog = DialogResult.OK Then
             InText(Me.TextBox1, "<!-- 图片宽度" & InsertEdit.NumericUpDown1.Value.ToString("00") & " -->", -1)
         End If
+        InsertEdit.Dispose()
     End Sub
 
     Private Sub Button9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button9.Click
@@ -232,11 +245,13 @@ Public Class EstablishWeb
 
             If Act Then
                 '保存文件
-                Me.SaveFileTo(MyDir & WebTemplateFN)
-                ' This must be set before Close, because Close raises Closing, which reads this
-                ' flag.
-                Me.IsButColse = True
-                Me.Close()
+                ' A failed save keeps the form open with its edits.
+                If Me.SaveFileTo(MyDir & WebTemplateFN) Then
+                    ' This must be set before Close, because Close raises Closing, which reads
+                    ' this flag.
+                    Me.IsButColse = True
+                    Me.Close()
+                End If
             Else
                 Me.Label1.Text = "放弃保存!"
             End If
@@ -268,8 +283,9 @@ Public Class EstablishWeb
                     Me.Label1.Text = "正在保存模板..."
                     ' Saving to another file leaves IsModi set and the form open. Closing later
                     ' still offers to save to the default template.
-                    Me.SaveFileTo(Me.SaveFileDialog1.FileName)
-                    Me.Label1.Text = "当前模板另存至文件:" & Me.SaveFileDialog1.FileName
+                    If Me.SaveFileTo(Me.SaveFileDialog1.FileName) Then
+                        Me.Label1.Text = "当前模板另存至文件:" & Me.SaveFileDialog1.FileName
+                    End If
                 Else
                     Me.Label1.Text = "就绪!"
                 End If
@@ -311,7 +327,8 @@ Public Class EstablishWeb
                 Select Case Act
                     Case DialogResult.Yes
                         '保存文件
-                        Me.SaveFileTo(MyDir & WebTemplateFN)
+                        ' A failed save cancels the close, as Cancel does.
+                        e.Cancel = Not Me.SaveFileTo(MyDir & WebTemplateFN)
                     Case DialogResult.No
                     Case DialogResult.Cancel
                         ' Cancel keeps the form open with its edits intact.

@@ -24,7 +24,7 @@ Public Class RepetitionF
         If IsRepetition Then
             Label1.Text = "以下文件保存后的文件名重复,请修改新文件名:"
             For I = 0 To RFile.Length - 1
-                ' One row for each member of a group; NewFName may hold a spare slot at its end.
+                ' One row for each member of a group.
                 For J = 0 To RFile(I).LVIndex.Length - 1
                     NItem = ListView1.Items.Add(RFile(I).NewFName(J))
                     NItem.SubItems.Add(RFile(I).ExtensionN)

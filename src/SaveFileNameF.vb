@@ -58,7 +58,7 @@ Public Class SaveFileNameF
                 ' Names are compared in upper case, so names that differ only in case count as
                 ' clashes.
                 HFPath = (HFileL(I).PathName & HFileL(I).NewFName).ToUpper
-                NExName = IO.Path.GetFileNameWithoutExtension(HFPath)
+                NExName = IO.Path.GetFileNameWithoutExtension(HFileL(I).NewFName)
                 For J = I + 1 To HFileL.Length - 1
                     If HFPath = (HFileL(J).PathName & HFileL(J).NewFName).ToUpper Then
                         '己与条目I重复
@@ -85,7 +85,7 @@ Public Class SaveFileNameF
                             RepF.NewFName(1) = NExName
                         Else
                             ReDim Preserve RepF.LVIndex(RepF.LVIndex.Length)
-                            ReDim Preserve RepF.NewFName(RepF.LVIndex.Length)
+                            ReDim Preserve RepF.NewFName(RepF.LVIndex.Length - 1)
                             '指向ListView
                             RepF.LVIndex(RepF.LVIndex.Length - 1) = J
                             RepF.NewFName(RepF.LVIndex.Length - 1) = NExName
@@ -299,7 +299,7 @@ Public Class SaveFileNameF
                     Application.DoEvents()
                     '取得数据
                     BBB = FListview01()
-                    ProgressBar1.Value = 4
+                    ProgressBar1.Value = AllProg1
                     Application.DoEvents()
                     If BBB Then
                         Label1.Text = "正在保存网页文件..."

@@ -444,6 +444,23 @@ Public Class JobTests
         CallPrivate(Editor, "Analysis_Click", Editor.Analysis, EventArgs.Empty)
         Assert.Equal("代码没有任何错误!", Editor.Label1.Text)
 
+        ' While a folder stands in the template's place, neither 保存 nor Yes on closing loses the
+        ' edits.
+        Dim Template As String = CPerson.MyDir & "WebTemplate.PH", Kept() As Byte = File.ReadAllBytes(Template)
+        File.Delete(Template)
+        Directory.CreateDirectory(Template)
+        Try
+            Using Answers As New ModalAnswers(DialogResult.Yes)
+                Editor.OKSave.PerformClick()
+                Editor.Close()
+                Assert.Equal({"错误提示", "提示", "错误提示"}, Answers.Captions)
+            End Using
+            Assert.True(Editor.Visible)
+        Finally
+            Directory.Delete(Template)
+            File.WriteAllBytes(Template, Kept)
+        End Try
+
         CloseForm(Editor, DialogResult.No)
     End Sub
 
