@@ -10,6 +10,7 @@ Module APIFunction
     Declare Function SetRect Lib "user32" (ByVal lpRect As RECT, ByVal X1 As Integer, ByVal Y1 As Integer, ByVal X2 As Integer, ByVal Y2 As Integer) As Integer
     Declare Function CreateRectRgnIndirect Lib "gdi32" (ByVal lpRect As RECT) As Integer
     Declare Function InvertRgn Lib "gdi32" (ByVal hdc As Integer, ByVal hRgn As Integer) As Integer
+    Declare Function DeleteObject Lib "gdi32" (ByVal hObject As Integer) As Integer
 
     Public Const SW_SHOW As Integer = 5
     Public Const SWP_NOSIZE As Integer = 1
@@ -42,8 +43,10 @@ Module APIFunction
         If IsInvert Then
             IsInvert = False
             ' Inverting a region twice restores its pixels, so clearing repeats the inversion.
-            ' IsInvert is reset first, so a second call does nothing.
+            ' IsInvert is reset first, so a second call does nothing. The region is then deleted,
+            ' as SetInvert makes a new one each time.
             InvertRgn(Hdc0, InvertRC)
+            DeleteObject(InvertRC)
         End If
     End Sub
 #End Region

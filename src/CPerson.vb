@@ -55,7 +55,7 @@ Module CPerson
     '* 功 能：判断字符串是否有效(文件路径和文件名字符串)
     '* 参 数：
     '*     Str  - 要判断的字符串
-    '* 返回值：如果返回 true,字符串Str为有效,false则说明Str有非法字符
+    '* 返回值：如果返回 true,说明Str有非法字符,false则字符串Str为有效(各调用处都按此判断)
     '==============================================================
     Public Function IFStr(ByVal Str As String) As Boolean
         ' On an exception, for example when Str is Nothing, a message is shown and the function
@@ -161,8 +161,9 @@ Module CPerson
     Public Function GetImageSize(ByVal FileName As String, ByRef ImageW As Integer, ByRef ImageH As Integer) As Boolean
         ' Only width and height are read. If the file cannot be opened or decoded, a message is
         ' shown, False is returned and ImageW and ImageH stay unchanged.
+        Dim InpicSt As FileStream = Nothing
         Try
-            Dim InpicSt As New FileStream(FileName, FileMode.Open, FileAccess.Read)
+            InpicSt = New FileStream(FileName, FileMode.Open, FileAccess.Read)
             Dim InpicBI As New Bitmap(InpicSt)
             ImageW = InpicBI.Width
             ImageH = InpicBI.Height
@@ -170,6 +171,7 @@ Module CPerson
             InpicBI = Nothing
             Return True
         Catch ex As Exception
+            If Not InpicSt Is Nothing Then InpicSt.Close()
             MessageBox.Show(ex.Message & ChrW(10) & Err.Description, "错误提示", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
             Return False
         End Try
@@ -487,6 +489,9 @@ Module CPerson
                         0, 0, InpicBI.Width, InpicBI.Height, _
                         GraphicsUnit.Pixel, HIA)
             ' The logo file is opened again for every picture processed.
+            HGs.Dispose()
+            InpicBI.Dispose()
+            HIA.Dispose()
             Input.Close()
             Input = Nothing
         End If
@@ -707,6 +712,7 @@ Module CPerson
                     InSB = New SolidBrush(Color.FromArgb(128, MyInTextT.TextColor))
                     HGs.DrawString(Inte, MyInTextT.TextFont, InSB, LT, WT, InSF)
             End Select
+            HGs.Dispose()
 
         End If
         ' Stage 3 is worth 5 points of the overall progress.
@@ -889,6 +895,7 @@ Module CPerson
                     InSB = New SolidBrush(Color.FromArgb(128, MyInTextT.TextColor))
                     HGs.DrawString(Inte, MyInTextT.TextFont, InSB, LT, WT, InSF)
             End Select
+            HGs.Dispose()
 
         End If
         Progress2(3, 100, PInt, ProgDel)
@@ -1039,7 +1046,7 @@ Module CPerson
                             HY += (HH - 255)
                             HH = 255
                         End If
-                        If HY > 255 Or HT > 255 Then
+                        If HY > 255 Then
                             HT += (HY - 255)
                             HY = 255
                         End If
@@ -2670,6 +2677,7 @@ Module CPerson
                 Return False
             End If
         Catch exc As Exception
+            If Not SR Is Nothing Then SR.Close()
             MessageBox.Show(exc.Message, "错误提示", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
         End Try
@@ -2839,7 +2847,7 @@ Module CPerson
                 If iii = FileAttributes.Directory Then
                     MessageBox.Show("请将""" & FileName & """文件夹删除或改变,否则无法保存样式", "错误提示", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Return False
-                ElseIf iii = FileAttributes.ReadOnly Then
+                ElseIf (iii And FileAttributes.ReadOnly) = FileAttributes.ReadOnly Then
                     ' A read-only settings file is made writable so the StreamWriter can overwrite
                     ' it.
                     File.SetAttributes(FileName, FileAttributes.Normal)

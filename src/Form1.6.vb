@@ -192,7 +192,7 @@ Partial Public Class Form1
 
         For I = 0 To FileName.Length - 1
 
-            NewLVItem = InFile(FileName(I), InsertI + 1 + OKInt)
+            NewLVItem = InFile(FileName(I), InsertI + OKInt)
 
             If NewLVItem Is Nothing Then
 
@@ -919,11 +919,11 @@ Partial Public Class Form1
 
     '重新计算列表项的序号位置
     Private Sub NewIndex(ByVal Index As Integer)
-        ' Rewrites the one-based numbers from Index to the end. Nothing changes when fewer than
-        ' two rows remain or Index is past the end.
+        ' Rewrites the one-based numbers from Index to the end. Nothing changes when no row
+        ' remains or Index is past the end.
         Dim J As Integer
 
-        If Me.ListView1.Items.Count > 1 And Me.ListView1.Items.Count > Index Then
+        If Me.ListView1.Items.Count > 0 And Me.ListView1.Items.Count > Index Then
 
             For J = Index To Me.ListView1.Items.Count - 1
                 Me.ListView1.Items(J).Text = J + 1

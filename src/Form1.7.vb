@@ -689,6 +689,7 @@ Partial Public Class Form1
                 If IsChange Then NewPreview()
             End If
         End With
+        OForm.Dispose()
     End Sub
 
 #End Region

@@ -352,6 +352,7 @@ Partial Public Class Form1
                 Call SetAllNFName()
             End If
         End If
+        MyNFName.Dispose()
     End Sub
 
     Private Sub BNewName_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BNewName.Click
@@ -360,6 +361,7 @@ Partial Public Class Form1
                 Dim MyRFName As New SaveFileNameF(ListView1, 1)
                 AddOwnedForm(MyRFName)
                 MyRFName.ShowDialog()
+                MyRFName.Dispose()
             End If
         Else
             MessageBox.Show("请打开要处理的文件,再进行重命名!", "提示", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -423,13 +425,20 @@ Partial Public Class Form1
                     ' must already end with a path separator.
                     Dim MyStream As New FileStream(ListView1.FocusedItem.SubItems.Item(7).Text & ListView1.FocusedItem.SubItems.Item(1).Text, FileMode.Open, FileAccess.Read) '刷新
                     Dim MBitmap As Bitmap
-                    MBitmap = New Bitmap(MyStream)
-                    ' A GIF is copied into a new Bitmap, so the preview holds its own image rather
-                    ' than one bound to the stream closed below.
-                    If MBitmap.RawFormat.Equals(ImageFormat.Gif) Then
-                        Dim MBitmap2 As New Bitmap(MBitmap)
-                        MBitmap = MBitmap2
-                    End If
+                    Try
+                        MBitmap = New Bitmap(MyStream)
+                    Catch
+                        ' A file that is no picture leaves no stream open.
+                        MyStream.Close()
+                        Throw
+                    End Try
+                    ' Every picture, not only a GIF, is copied into a new Bitmap, so the preview
+                    ' holds its own image rather than one bound to the stream closed below. The
+                    ' stream's Bitmap and the picture shown before are released.
+                    Dim MBitmap2 As New Bitmap(MBitmap)
+                    MBitmap.Dispose()
+                    MBitmap = MBitmap2
+                    If Not PictureBox1.Image Is Nothing Then PictureBox1.Image.Dispose()
                     PictureBox1.Image = Nothing
                     PictureBox1.Image = MBitmap
                     MyStream.Close()

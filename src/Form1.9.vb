@@ -381,6 +381,7 @@ Partial Public Class Form1
             itms.SubItems(4).Text = tg.TextBox2.Text & System.IO.Path.GetExtension(itms.SubItems(4).Text)
             If vb Then NewPreview()
         End If
+        tg.Dispose()
     End Sub
 
     Private Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem1.Click

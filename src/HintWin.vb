@@ -28,6 +28,7 @@ Public Class HintWin
             Me.Height = CInt(jmsize.Height + 16)
             MBS = New SolidBrush(Color.Black)
             .DrawString(InText, Me.Font, MBS, New RectangleF(8, 8, jmsize.Width, jmsize.Height))
+            MBS.Dispose()
         End With
     End Sub
 
@@ -41,6 +42,7 @@ Public Class HintWin
         jmsize = g.MeasureString(InText & ", " & Me.Width, Me.Font, 550)
         Me.Width = CInt(jmsize.Width + 16)
         Me.Height = CInt(jmsize.Height + 16)
+        g.Dispose()
     End Sub
 
 End Class

@@ -66,6 +66,7 @@ Public Class JobTests
         Dim Folder As String = NewFolder()
         Dim C As String = MakePicture(Folder, "c.jpg", 8, 8, Color.Red), D As String = MakePicture(Folder, "d.jpg", 8, 8, Color.Red)
         F = StartForm()
+        CPerson.MyInTextT.InText = "&<行号>&"
         ' The added rows stay selected with none focused; the right click is on the second.
         AddFiles(F, MakePicture(Folder, "a.jpg", 8, 8, Color.Red), MakePicture(Folder, "b.jpg", 8, 8, Color.Red))
         Dim Row As Rectangle = F.ListView1.Items(1).Bounds
@@ -77,6 +78,8 @@ Public Class JobTests
         End Using
 
         Assert.Equal({"1a.jpg", "2c.jpg", "3d.jpg", "4b.jpg"}, RowNames(F))
+        ' The inserted rows' insert texts number them by the rows they stand in.
+        Assert.Equal({"2", "3"}, {F.ListView1.Items(1).SubItems(2).Text, F.ListView1.Items(2).SubItems(2).Text})
         Assert.True(F.ListView1.Items(1).Selected)
     End Sub
 
