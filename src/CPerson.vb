@@ -55,7 +55,7 @@ Module CPerson
     '* 功 能：判断字符串是否有效(文件路径和文件名字符串)
     '* 参 数：
     '*     Str  - 要判断的字符串
-    '* 返回值：如果返回 true,说明Str有非法字符,false则字符串Str为有效(各调用处都按此判断)
+    '* 返回值：如果返回 true,说明Str有非法字符,false则字符串Str为有效
     '==============================================================
     Public Function IFStr(ByVal Str As String) As Boolean
         ' On an exception, for example when Str is Nothing, a message is shown and the function

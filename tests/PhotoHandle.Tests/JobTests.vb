@@ -449,7 +449,7 @@ Public Class JobTests
 
         ' While a folder stands in the template's place, neither 保存 nor Yes on closing loses the
         ' edits.
-        Dim Template As String = CPerson.MyDir & "WebTemplate.PH", Kept() As Byte = File.ReadAllBytes(Template)
+        Dim Template As String = CPerson.MyDir & CPerson.WebTemplateFN, Kept() As Byte = File.ReadAllBytes(Template)
         File.Delete(Template)
         Directory.CreateDirectory(Template)
         Try
