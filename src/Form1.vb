@@ -1,5 +1,16 @@
+#Region "Imports"
+
+Imports Microsoft.VisualBasic
+Imports System
+Imports System.Drawing
+Imports System.Windows.Forms
+Imports System.Data.SqlTypes
+Imports System.Drawing.Text
 Imports System.Drawing.Drawing2D
+Imports System.Drawing.Imaging
 Imports System.Threading
+#End Region
+
 Partial Public Class Form1
     Inherits Form
 #Region " Windows Form Designer generated code "

@@ -6,10 +6,6 @@ Imports System.IO
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-#Region " Windows 窗体设计器生成的代码 "
-
-#End Region
-
     '打开文件夹中的文件
     Private Sub OpenPathF(ByVal PathS As String, ByVal IsOpenSon As Boolean, _
                             ByVal IsJPG As Boolean, ByVal IsGIF As Boolean, _
