@@ -138,7 +138,7 @@ Partial Public Class Form1
             If dg + HintW.Width > SystemInformation.WorkingArea.Width Then
                 dg = e.X - 2 - HintW.Width
             End If
-            SetWindowPos(HintWH32, -1, dg, dh, 0, 0, 81)
+            SetWindowPos(HintWH32, HWND_TOPMOST, dg, dh, 0, 0, SWP_NOSIZE Or SWP_NOACTIVATE Or SWP_SHOWWINDOW)
         End If
         ' Effect is set only for drags that DragEnter accepted.
         If IsDragOk Then
@@ -392,7 +392,7 @@ Partial Public Class Form1
                 ' A file that no longer exists is reported and then removed from the list.
                 If System.IO.File.Exists(EnPath) Then
                     ' Quotes keep a path with spaces as one argument.
-                    ShellExecute(0, "open", """" & EnPath & """", "", "", 5)
+                    ShellExecute(0, "open", """" & EnPath & """", "", "", SW_SHOW)
                 Else
                     MessageBox.Show("无法找到""" & EnPath & """文件,请确定正确位置" & vbCrLf & "注:文件将从列表中删除", "错误提示", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     StatusBarPanel5.Text = "找不到文件"
