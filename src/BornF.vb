@@ -101,7 +101,7 @@ Public Class BornF
                         HFileL(i).NewPName = BLV.Items(i).SubItems(7).Text
                         HFileL(i).PathName = BLV.Items(i).SubItems(7).Text
                         HFileL(i).InTextS = BLV.Items(i).SubItems(2).Text
-                        HFileL(i).IsInPicB = CBool(BLV.Items(i).SubItems(3).Text = "是")
+                        HFileL(i).IsInPicB = (BLV.Items(i).SubItems(3).Text = "是")
                         HFileL(i).IsRF = False
                         ' Building the list covers 0 to 25 of ProgressBar2; the existence check
                         ' later covers 75 to 100.
@@ -115,7 +115,7 @@ Public Class BornF
                         HFileL(i).NewPName = BLV.Items(i).SubItems(7).Text
                         HFileL(i).PathName = BLV.Items(i).SubItems(7).Text
                         HFileL(i).InTextS = BLV.Items(i).SubItems(2).Text
-                        HFileL(i).IsInPicB = CBool(BLV.Items(i).SubItems(3).Text = "是")
+                        HFileL(i).IsInPicB = (BLV.Items(i).SubItems(3).Text = "是")
                         HFileL(i).IsRF = False
                         Prog1(1, 25 * (i + 1) / BLV.Items.Count)
                     Next
@@ -127,7 +127,7 @@ Public Class BornF
                         HFileL(i).NewPName = BLV.Items(i).SubItems(7).Text
                         HFileL(i).PathName = BLV.Items(i).SubItems(7).Text
                         HFileL(i).InTextS = BLV.Items(i).SubItems(2).Text
-                        HFileL(i).IsInPicB = CBool(BLV.Items(i).SubItems(3).Text = "是")
+                        HFileL(i).IsInPicB = (BLV.Items(i).SubItems(3).Text = "是")
                         HFileL(i).IsRF = False
                         Prog1(1, 25 * (i + 1) / BLV.Items.Count)
                     Next
@@ -139,7 +139,7 @@ Public Class BornF
                         HFileL(i).PathName = BLV.Items(i).SubItems(7).Text
                         HFileL(i).NewPName = BLV.Items(i).SubItems(7).Text
                         HFileL(i).InTextS = BLV.Items(i).SubItems(2).Text
-                        HFileL(i).IsInPicB = CBool(BLV.Items(i).SubItems(3).Text = "是")
+                        HFileL(i).IsInPicB = (BLV.Items(i).SubItems(3).Text = "是")
                         HFileL(i).IsRF = False
                         Prog1(1, 25 * (i + 1) / BLV.Items.Count)
                     Next
@@ -159,7 +159,7 @@ Public Class BornF
 
         ' If there is no format change, no rename and no new folder, each output overwrites its
         ' source, so only a confirmation is asked.
-        If (FileExt <> "" Or CBool(MyPHEstablish.IsNewFN) Or MyPHEstablish.ToNewPath) Then
+        If (FileExt <> "" Or MyPHEstablish.IsNewFN Or MyPHEstablish.ToNewPath) Then
 
             Dim RFS, LFILEEE As Integer
             Dim LFNAME, TFNAME As String

@@ -665,21 +665,21 @@ Module CPerson
 
                     '字体较亮的一层RGB值
                     If MyInTextT.TextColor.R > 178 Then
-                        HexRI = CInt((CDbl(MyInTextT.TextColor.R) / 2))
+                        HexRI = CInt(MyInTextT.TextColor.R / 2)
                     Else
-                        HexRI = CInt((CDbl(255) - ((CDbl(255) - MyInTextT.TextColor.R) / 2)))
+                        HexRI = CInt(255 - (255 - MyInTextT.TextColor.R) / 2)
                     End If
 
                     If MyInTextT.TextColor.G > 105 Then
-                        HexGI = CInt((CDbl(MyInTextT.TextColor.G) / 2))
+                        HexGI = CInt(MyInTextT.TextColor.G / 2)
                     Else
-                        HexGI = CInt((CDbl(255) - ((CDbl(255) - MyInTextT.TextColor.G) / 2)))
+                        HexGI = CInt(255 - (255 - MyInTextT.TextColor.G) / 2)
                     End If
 
                     If MyInTextT.TextColor.B > 217 Then
-                        HexBI = CInt((CDbl(MyInTextT.TextColor.B) / 2))
+                        HexBI = CInt(MyInTextT.TextColor.B / 2)
                     Else
-                        HexBI = CInt((CDbl(255) - ((CDbl(255) - MyInTextT.TextColor.B) / 2)))
+                        HexBI = CInt(255 - (255 - MyInTextT.TextColor.B) / 2)
                     End If
 
                     ' Font.Size \ 10 is a whole-pixel offset: size 12 gives 1, size 25 gives 2 and
@@ -855,21 +855,21 @@ Module CPerson
 
                     '字体较亮的一层RGB值
                     If MyInTextT.TextColor.R > 178 Then
-                        HexRI = CInt((CDbl(MyInTextT.TextColor.R) / 2))
+                        HexRI = CInt(MyInTextT.TextColor.R / 2)
                     Else
-                        HexRI = CInt((CDbl(255) - ((CDbl(255) - MyInTextT.TextColor.R) / 2)))
+                        HexRI = CInt(255 - (255 - MyInTextT.TextColor.R) / 2)
                     End If
 
                     If MyInTextT.TextColor.G > 105 Then
-                        HexGI = CInt((CDbl(MyInTextT.TextColor.G) / 2))
+                        HexGI = CInt(MyInTextT.TextColor.G / 2)
                     Else
-                        HexGI = CInt((CDbl(255) - ((CDbl(255) - MyInTextT.TextColor.G) / 2)))
+                        HexGI = CInt(255 - (255 - MyInTextT.TextColor.G) / 2)
                     End If
 
                     If MyInTextT.TextColor.B > 217 Then
-                        HexBI = CInt((CDbl(MyInTextT.TextColor.B) / 2))
+                        HexBI = CInt(MyInTextT.TextColor.B / 2)
                     Else
-                        HexBI = CInt((CDbl(255) - ((CDbl(255) - MyInTextT.TextColor.B) / 2)))
+                        HexBI = CInt(255 - (255 - MyInTextT.TextColor.B) / 2)
                     End If
 
                     Dim HIL As Integer = MyInTextT.TextFont.Size \ 10 '偏移值

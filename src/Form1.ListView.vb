@@ -35,7 +35,7 @@ Partial Public Class Form1
         Dim tx1, tx2 As String
         Dim i As Integer
         If vb Then
-            StatusBarPanel5.Text = "拖入" & CStr(DragFName.Length) & "个对像。"
+            StatusBarPanel5.Text = "拖入" & DragFName.Length & "个对像。"
             HintWShow = True
             tx1 = ""
             tx2 = "" '分割符
@@ -63,14 +63,14 @@ Partial Public Class Form1
             Next
             ' Example: three JPG files and one other file give "拖入 4 个文件", a line break, then
             ' "3个JPG,1个格式错误".
-            tx1 = "拖入 " & CStr(CountS) & " 个文件" & vbCrLf
+            tx1 = "拖入 " & CountS & " 个文件" & vbCrLf
             ' A drop that is all JPG, all GIF or all BMP clears HintWShow. The hint appears only
             ' for mixed drops or drops with unsupported files.
             If CountJ = CountS Then
                 HintWShow = False
             Else
                 If CountJ <> 0 Then
-                    tx1 &= CStr(CountJ) & "个JPG"
+                    tx1 &= CountJ & "个JPG"
                     tx2 = ","
                 End If
             End If
@@ -78,7 +78,7 @@ Partial Public Class Form1
                 HintWShow = False
             Else
                 If CountG <> 0 Then
-                    tx1 &= tx2 & CStr(CountG) & "个GIF"
+                    tx1 &= tx2 & CountG & "个GIF"
                     tx2 = ","
                 End If
             End If
@@ -86,7 +86,7 @@ Partial Public Class Form1
                 HintWShow = False
             Else
                 If CountT <> 0 Then
-                    tx1 &= tx2 & CStr(CountT) & "个BMP"
+                    tx1 &= tx2 & CountT & "个BMP"
                     tx2 = ","
                 End If
             End If
@@ -97,7 +97,7 @@ Partial Public Class Form1
                 tx1 = "拖入文件格式错误！"
             Else
                 If CountB <> 0 Then
-                    tx1 &= tx2 & CStr(CountB) & "个格式错误"
+                    tx1 &= tx2 & CountB & "个格式错误"
                     tx2 = ","
                 End If
             End If

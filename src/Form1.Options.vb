@@ -8,7 +8,7 @@ Partial Public Class Form1
     Private Sub RBResultInT1_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RBResultInT1.CheckedChanged, RBResultInT2.CheckedChanged, RBResultInT3.CheckedChanged, RBResultInT4.CheckedChanged
         ' CheckedChanged fires on the radio button being cleared as well as the one being checked.
         ' Acting only on the checked one keeps the preview from being rebuilt twice per click.
-        If CType(sender.Checked, Boolean) Then
+        If sender.Checked Then
             ' The cases match the designer control names as text, so renaming a button makes it
             ' silently stop setting ResultInT.
             Select Case sender.name
@@ -27,7 +27,7 @@ Partial Public Class Form1
 
 
     Private Sub RBTextLT_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RBTextCT.CheckedChanged, RBTextCB.CheckedChanged, RBTextLT.CheckedChanged, RBTextLB.CheckedChanged, RBTextRT.CheckedChanged, RBTextRB.CheckedChanged, RBTextC.CheckedChanged
-        If CType(sender.Checked, Boolean) Then
+        If sender.Checked Then
             Select Case sender.name
                 Case "RBTextLT"
                     ' TextPosi numbers the grid row by row: top 1-3, centre 4, bottom 5-7. The
@@ -125,7 +125,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub RBRectT_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RBRectT.CheckedChanged, RBRectB.CheckedChanged, RBRectL.CheckedChanged, RBRectR.CheckedChanged
-        If CType(sender.Checked, Boolean) Then
+        If sender.Checked Then
             Select Case sender.name
                 Case "RBRectT"
                     MyInTextT.RectPosi = 1
@@ -155,7 +155,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub RBEffect_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RBEffect2.CheckedChanged, RBEffect1.CheckedChanged, RBEffect3.CheckedChanged, RBEffect4.CheckedChanged, RBEffect5.CheckedChanged, RBEffect6.CheckedChanged
-        If CType(sender.Checked, Boolean) Then
+        If sender.Checked Then
             Select Case sender.name
                 Case "RBEffect1"
                     ' EffectMethod counts from 0, unlike the other options here, which count from
@@ -196,7 +196,7 @@ Partial Public Class Form1
         ' no row to swap with.
         If LBPreface.SelectedIndex <> -1 And LBPreface.SelectedIndex <> LBPreface.Items.Count - 1 Then
             Dim i As Integer = LBPreface.SelectedIndex
-            Dim S As String = CStr(LBPreface.Items(i))
+            Dim S As String = LBPreface.Items(i)
             LBPreface.Items(i) = LBPreface.Items(i + 1)
             LBPreface.Items(i + 1) = S
             LBPreface.SelectedIndex = i + 1
@@ -212,10 +212,8 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub ToPreface()
         Dim i As Integer
-        Dim B As Object
         For i = 0 To LBPreface.Items.Count - 1
-            B = LBPreface.Items(i)
-            Select Case B
+            Select Case LBPreface.Items(i)
                 Case "图片大小"
                     MyPHEstablish.Preface(i) = 1
                 Case "插入图片"
@@ -273,7 +271,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub RBSaveFormat1_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RBSaveFormat1.CheckedChanged, RBSaveFormat2.CheckedChanged, RBSaveFormat3.CheckedChanged, RBSaveFormat4.CheckedChanged
-        If CType(sender.Checked, Boolean) Then
+        If sender.Checked Then
             Select Case sender.name
                 Case "RBSaveFormat1"
                     ' The format only affects saving, so no preview is rebuilt.

@@ -275,7 +275,7 @@ Partial Public Class Form1
                 '-------------------------------------------------------------------
                 If FolderBrowserDialog1.ShowDialog = MsgBoxResult.Ok Then
                     ' 新建窗口设置搜索条件
-                    Dim OForm As Form = New PathType
+                    Dim OForm As New PathType
                     Me.AddOwnedForm(OForm)
                     '-------------------------------------------------------------------
                     ' 点击设置搜素条件的窗口的“OK”按钮
@@ -285,7 +285,7 @@ Partial Public Class Form1
                         ' The counters start at zero and are read after OpenPathF. Example: 10
                         ' found, 7 added, 3 failed gives "一共打开10个文件,成功添加7文件,3文件添加失败".
                         OAddAll = 0 : OFail = 0 : OAll = 0
-                        OpenPathF(FolderBrowserDialog1.SelectedPath, CType(OForm, PathType).CBSon.Checked, CType(OForm, PathType).CB1.Checked, CType(OForm, PathType).CB2.Checked, CType(OForm, PathType).CB3.Checked, OAddAll, OFail, OAll)
+                        OpenPathF(FolderBrowserDialog1.SelectedPath, OForm.CBSon.Checked, OForm.CB1.Checked, OForm.CB2.Checked, OForm.CB3.Checked, OAddAll, OFail, OAll)
                         Dim ss As String
                         If OAll = 0 Then
                             ss = "没有搜索到合适的文件!"
