@@ -13,13 +13,7 @@ Public Class EstablishWeb
     Private Function OpenFileTo(ByVal FName As String) As Boolean
         Try
             Me.Label1.Text = "正在从文件:" & FName & "载入模板..."
-            Dim ALine As String
-            Dim A2048 As String
-            Dim AllText As String
             Dim sr As New System.IO.StreamReader(FName, System.Text.Encoding.Default)
-            ALine = ""
-            A2048 = ""
-            AllText = ""
             ' Assigning Text raises TextChanged, which sets IsModi. Callers that load a template
             ' without editing it have to clear the flag themselves.
             Me.TextBox1.Text = sr.ReadToEnd

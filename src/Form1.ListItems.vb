@@ -178,7 +178,7 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub InsertFileS(ByVal FileName() As String, ByVal InsertI As Integer)
         Dim I As Integer, AllInt As Integer, OKInt As Integer, tLVItem() As ListViewItem
-        Dim NewLVItem As ListViewItem, AllStr As String, K As Integer, J As Integer
+        Dim NewLVItem As ListViewItem, AllStr As String, J As Integer
         OKInt = 0
         AllInt = 0
 
@@ -509,7 +509,7 @@ Partial Public Class Form1
     ''' </summary>
     Private Function SetNewFName(ByVal FileName As String, _
                                     ByVal SInTextS As String, ByVal ItemIndex As Integer) As String
-        Dim KzmS, NewFName As String, I As Integer
+        Dim KzmS, NewFName As String
 
         KzmS = Path.GetExtension(FileName)
         NewFName = ""
@@ -623,7 +623,7 @@ Partial Public Class Form1
         ' drop past the last row. Selected rows are cloned into TLVItemR and the rows between them
         ' are shifted with MoveLItem. At the end the clones are written back and reselected.
         Dim TLItem As ListViewItem, IIndex As Integer, DragISURi As Integer, TLVItemR() As ListViewItem
-        Dim TargetTIRI As Integer, SelectedI As Integer, J As Integer, AllI As Integer, K As Integer, MoveC As Integer
+        Dim TargetTIRI As Integer, SelectedI As Integer, J As Integer, AllI As Integer, K As Integer
         Dim SIIInsertB As Boolean, MoveUpB As Boolean, SIIEnd As Integer
 
         SIIInsertB = False
@@ -770,7 +770,7 @@ Partial Public Class Form1
     Private Function MoveLItem(ByVal MoveI As Integer, ByVal SItemI As Integer, _
                                 Optional ByVal EItemI As Integer = -1, _
                                  Optional ByVal MoveUp As Boolean = False)
-        Dim I As Integer, MoveC As Integer, J As Integer, L As Integer, SItem As ListViewItem, CItem As ListViewItem
+        Dim I As Integer, MoveC As Integer, J As Integer, SItem As ListViewItem, CItem As ListViewItem
         Dim ItemC As Integer
         ' Nothing is moved for a zero count or for a range whose end comes before its start.
         If (SItemI > EItemI And EItemI <> -1) Or MoveI = 0 Then Exit Function
@@ -877,7 +877,7 @@ Partial Public Class Form1
 
     '删除所选条目
     Private Sub DelSeleItems()
-        Dim SeNum As Integer, SeCNum As Integer, SeIndex As Integer
+        Dim SeNum As Integer, SeIndex As Integer
 
         If Me.ListView1.SelectedIndices.Count > 0 Then
 

@@ -167,10 +167,9 @@ Partial Public Class Form1
             ddo.SetData(DataFormats.FileDrop, DragFiles)
             StatusBarPanel5.Text = "拖动选中对象"
             IsMeDrag = True
-            Dim DropEF As DragDropEffects
             ' DoDragDrop blocks until the drag ends, so IsMeDrag stays True for the whole drag,
             ' including drops back onto this list.
-            DropEF = ListView1.DoDragDrop(ddo, DragDropEffects.Copy)
+            ListView1.DoDragDrop(ddo, DragDropEffects.Copy)
             IsMeDrag = False
             StatusBarPanel5.Text = "就绪."
         End If
