@@ -503,7 +503,7 @@ Public Class BornF
 
 #Region "  按钮触发事件:"
 
-    Private Sub BornF_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+    Private Sub BornF_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Shown
         ' The long analysis and processing run once the form is on screen, so progress, pause and
         ' stop are there while they run. Under Mono, Visible = True inside Load does not put the
         ' form on screen yet, hence Shown.

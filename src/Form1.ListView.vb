@@ -7,7 +7,7 @@ Partial Public Class Form1
 
     Private Sub ListView1_DragEnter(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles ListView1.DragEnter
         '接收
-        Dim vb As Boolean = False
+        Dim IsOK As Boolean = False
         ' Reset on every enter so names from an earlier drag never carry over.
         AddSFName = Nothing
         Dim DragFName() As String
@@ -16,25 +16,25 @@ Partial Public Class Form1
         If e.Data.GetDataPresent("PhotoHandleListItem") Then
             DragType = DragDropEffects.Copy
             DragFName = e.Data.GetData("PhotoHandleListItem")
-            vb = True
+            IsOK = True
         ElseIf e.Data.GetDataPresent("FileDrop") Then
             DragType = DragDropEffects.Copy
             DragFName = e.Data.GetData("FileDrop")
-            vb = True
+            IsOK = True
         ElseIf e.Data.GetDataPresent("FileName") Then
             DragType = DragDropEffects.Copy
             DragFName = e.Data.GetData("FileName")
-            vb = True
+            IsOK = True
         ElseIf e.Data.GetDataPresent("FileNameW") Then
             DragType = DragDropEffects.Copy
             DragFName = e.Data.GetData("FileNameW")
-            vb = True
+            IsOK = True
         End If
 
         Dim CountS, CountJ, CountG, CountT, CountB As Integer
         Dim tx1, tx2 As String
         Dim i As Integer
-        If vb Then
+        If IsOK Then
             StatusBarPanel5.Text = "拖入" & DragFName.Length & "个对像。"
             HintWShow = True
             tx1 = ""
@@ -93,7 +93,7 @@ Partial Public Class Form1
             ' With no supported file the drag is refused, since IsDragOk stays False and DragOver
             ' never sets an effect. An empty list also lands here, because 0 equals CountS.
             If CountB = CountS Then
-                vb = False
+                IsOK = False
                 tx1 = "拖入文件格式错误！"
             Else
                 If CountB <> 0 Then
@@ -107,7 +107,7 @@ Partial Public Class Form1
                 HintW.GetMeSize()
             End If
         End If
-        IsDragOk = vb
+        IsDragOk = IsOK
     End Sub
 
     Private Sub ListView1_DragLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListView1.DragLeave
@@ -361,13 +361,13 @@ Partial Public Class Form1
         tg.CheckBox1.Checked = (itms.SubItems(3).Text = "是")
         tg.TextBox2.Text = System.IO.Path.GetFileNameWithoutExtension(itms.SubItems(4).Text)
         If tg.ShowDialog = DialogResult.OK Then
-            Dim vb As Boolean = False
+            Dim IsChange As Boolean = False
             ' The preview is rebuilt only when the caption changed and CPerson.MyInTextT.IsInText
             ' is set, or the flag changed and CPerson.MyInPicT.InPic is set. A renamed output
             ' alone does not rebuild it.
             If tg.TextBox1.Text <> itms.SubItems(2).Text Then
                 itms.SubItems(2).Text = Trim(tg.TextBox1.Text)
-                vb = CPerson.MyInTextT.IsInText
+                IsChange = CPerson.MyInTextT.IsInText
             End If
             If tg.CheckBox1.Checked <> (itms.SubItems(3).Text = "是") Then
                 If tg.CheckBox1.Checked Then
@@ -375,10 +375,10 @@ Partial Public Class Form1
                 Else
                     itms.SubItems(3).Text = "否"
                 End If
-                If CPerson.MyInPicT.InPic Then vb = True
+                If CPerson.MyInPicT.InPic Then IsChange = True
             End If
             itms.SubItems(4).Text = tg.TextBox2.Text & System.IO.Path.GetExtension(itms.SubItems(4).Text)
-            If vb Then NewPreview()
+            If IsChange Then NewPreview()
         End If
         tg.Dispose()
     End Sub

@@ -237,26 +237,26 @@ Public Class SaveFileNameF
                 'File 己存在
                 If MessageBox.Show("文件: " & OFileNe & vbCrLf & "重命名为: " & FileN & vbCrLf & "的文件己存在,是否重新输入文件名(否则放弃重命名)", "提示", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
                     '重新输入文件名
-                    Dim ssa As String = IO.Path.GetFileNameWithoutExtension(OFileNe), ggg As Boolean = False
+                    Dim NameS As String = IO.Path.GetFileNameWithoutExtension(OFileNe)
                     ' Cancel or an empty answer ends with False. A blank or invalid name asks
                     ' again.
-                    Do Until ggg
-                        ssa = InputBox("请输入文件:" & OFileNe & vbCrLf & "的新文件名", "重命名", ssa)
-                        If ssa = "" Then Return False
+                    Do
+                        NameS = InputBox("请输入文件:" & OFileNe & vbCrLf & "的新文件名", "重命名", NameS)
+                        If NameS = "" Then Return False
                         '检查新文件名是否符合要求
-                        Dim MMS As String = ""
-                        If Trim(ssa) = "" Then
-                            MMS = "请勿输入空文件名!"
+                        Dim msg As String = ""
+                        If Trim(NameS) = "" Then
+                            msg = "请勿输入空文件名!"
                         Else
-                            If CPerson.IFStr(ssa) Then MMS = "文件名不能包含下列字符: \/:*?""<>|"
+                            If CPerson.IFStr(NameS) Then msg = "文件名不能包含下列字符: \/:*?""<>|"
                         End If
-                        If MMS = "" Then
+                        If msg = "" Then
                             ' Keeps the extension of the planned name and retries the move, so
                             ' another clash prompts again.
-                            HFL.NewFName = Trim(ssa) & IO.Path.GetExtension(HFL.NewFName)
+                            HFL.NewFName = Trim(NameS) & IO.Path.GetExtension(HFL.NewFName)
                             Return SvaeFName(SLV, HFL)
                         Else
-                            MessageBox.Show(MMS, "提示", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                            MessageBox.Show(msg, "提示", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         End If
                     Loop
                 Else
@@ -269,12 +269,12 @@ Public Class SaveFileNameF
             Return False
         End Try
     End Function
-    Private Sub SaveFileNameF_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+    Private Sub SaveFileNameF_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
         ' The whole job runs once the form is on screen, so its progress shows; under Mono,
         ' Visible = True inside Load does not put the form on screen yet, hence Shown.
         Visible = True
         Button1.Enabled = False
-        Dim BBB As Boolean = True
+        Dim IsOK As Boolean = True
         Select Case CateI
             Case 1 '重命名功能
                 If FListview() Then SvaeFNameS()
@@ -292,27 +292,27 @@ Public Class SaveFileNameF
                 Label1.Text = "正在分析网页模版是否正常..."
                 Label2.Text = ""
                 Application.DoEvents()
-                BBB = CPerson.AnalysisSaveWeb(BLV.Items.Count, HTML, PageSize, CP)
-                If BBB Then
+                IsOK = CPerson.AnalysisSaveWeb(BLV.Items.Count, HTML, PageSize, CP)
+                If IsOK Then
                     AllProg(1, 100)
                     AllProg1 += ProgInte1
                     Application.DoEvents()
                     '取得数据
-                    BBB = FListview01()
+                    IsOK = FListview01()
                     ProgressBar1.Value = AllProg1
                     Application.DoEvents()
-                    If BBB Then
+                    If IsOK Then
                         Label1.Text = "正在保存网页文件..."
                         Label2.Text = "正在分析生成网页文件..."
                         Application.DoEvents()
-                        BBB = CPerson.SaveWebFile(HFileL, HFileL.Length, HTML, PageSize, CP, AddressOf Prog1)
+                        IsOK = CPerson.SaveWebFile(HFileL, HFileL.Length, HTML, PageSize, CP, AddressOf Prog1)
                     End If
                 End If
                 Label1.Text = "成功保存网页文件。"
                 Label2.Text = ""
                 AllProg(4, 100)
                 ' On failure the form closes at once instead of waiting for the button.
-                If BBB = False Then
+                If IsOK = False Then
                     AllProg(4, 100)
                     Close()
                 End If
