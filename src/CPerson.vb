@@ -2839,15 +2839,15 @@ Module CPerson
     Public Function WriterInstallFile(ByVal FileName As String) As Boolean
         ' Writes every setting as "name=value", one per line, in the form SetInStall reads back.
         ' For the font the order matters: name, then size, then the style flags.
-        Dim iii As FileAttributes
+        Dim FAttr As FileAttributes
         Dim SW As StreamWriter
         Try
             If File.Exists(FileName) Then
-                iii = File.GetAttributes(FileName)
-                If iii = FileAttributes.Directory Then
+                FAttr = File.GetAttributes(FileName)
+                If FAttr = FileAttributes.Directory Then
                     MessageBox.Show("请将""" & FileName & """文件夹删除或改变,否则无法保存样式", "错误提示", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Return False
-                ElseIf (iii And FileAttributes.ReadOnly) = FileAttributes.ReadOnly Then
+                ElseIf (FAttr And FileAttributes.ReadOnly) = FileAttributes.ReadOnly Then
                     ' A read-only settings file is made writable so the StreamWriter can overwrite
                     ' it.
                     File.SetAttributes(FileName, FileAttributes.Normal)
