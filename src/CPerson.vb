@@ -2044,13 +2044,12 @@ Module CPerson
 
                         If gWebFileC > 1 Then
                             Dim FHPP, FHPP2 As String
-                            Dim IC, IC1 As Integer
+                            Dim IC As Integer
                             ' Further pages add a three-digit number before the extension, so
                             ' "photos.htm" is followed by "photos002.htm" and "photos003.htm". The
                             ' chosen name must contain a ".".
                             FHPP = WebDir.Substring(0, WebDir.LastIndexOf("."))
                             FHPP2 = WebDir.Substring(WebDir.LastIndexOf("."))
-                            IC1 = 1
                             IC = 0
                             ReDim Preserve gWebFile(gWebFileC - 1)
                             For IC = 2 To gWebFileC
